@@ -57,9 +57,8 @@ Public Class C_TBL_Fechas_Programar
         If (Validar_Datos = "") Then
             Try
                 'conexion
-                v_Cadena = str_NombreDataBase
-                ' str_NombreDataBase goes straight into the SqlConnection constructor, so it must
-                ' hold a full connection string.
+                v_Cadena = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
+                ' C_strConexionSQL maps the database name to a full connection string.
                 vl_conn = New SqlClient.SqlConnection(v_Cadena)
                 'Procedimiento almacenado
 

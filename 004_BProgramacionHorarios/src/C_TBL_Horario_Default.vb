@@ -35,7 +35,7 @@ Public Class C_TBL_Horario_Default
         Dim sqlDato As New SqlParameter
         If str_Validacion = "" Then
             Try
-                str_Conexion = str_NombreDataBase
+                str_Conexion = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
                 sqlConexion = New SqlConnection(str_Conexion)
                 '>->
                 sqlComando = New SqlCommand("SP_SET_INSERT_TBL_Horario_Default ", sqlConexion)

@@ -147,7 +147,7 @@ Public Class C_TBL_Horario_Programar
         If sMensaje = "" Then
             Try
                 'Creo la cadena de conexion y lo agrego al objeto de conexion
-                Dim strConnString As String = str_NombreDataBase
+                Dim strConnString As String = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
                 oConexion = New SqlConnection(strConnString)
                 'Parametros de entrada del comando
                 oComando = New SqlCommand("SP_SET_INSERT_TBL_Horario_Programar ", oConexion)
