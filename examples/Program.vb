@@ -3,6 +3,7 @@ Module Program
 
     Sub Main()
         EjemploHorarios()
+        EjemploAdminImagenes()
     End Sub
 
     ' 004: store a week's hours, a special range, and ask for the hours of two dates.
@@ -17,6 +18,20 @@ Module Program
         For Each fecha In {"20261223", "20261225", "20261227"}
             Console.WriteLine("Horario del " & fecha & ": " & horarioProgramar.F_Obtener_Horario_Actual(fecha))
         Next
+    End Sub
+
+    ' 005: a company with a home header whose code text is kept in 2,000-character rows.
+    Sub EjemploAdminImagenes()
+        Console.WriteLine("== 005 BAdminImagenes ==")
+        Const BD As String = "DB_AdminEvtato"
+        Dim idCompania = New B_AdminImagenes.C_TBL_COMPANIA().F_SET_INSERT_TBL_COMPANIA("Hotel Peninsula", "ejemplo", BD)
+        Console.WriteLine("Compania id: " & idCompania)
+        Dim codigo As New B_AdminImagenes.C_CodigoImagenes
+        Dim texto = String.Concat(Enumerable.Range(1, 150).Select(Function(i) "<img src='home" & i & ".jpg'/>"))
+        Dim idFicha = codigo.F_IngresarFicha(idCompania, "HOME", texto, "ejemplo", BD)
+        Dim leido = codigo.F_ObtenerFichaDetalle(idFicha, BD)
+        Console.WriteLine("Cabecero id: " & idFicha & ", " & texto.Length & " caracteres guardados, " & leido.Length & " leidos, iguales: " & (leido = texto))
+        Console.WriteLine("Inicio del texto: " & leido.Substring(0, 60))
     End Sub
 
 End Module

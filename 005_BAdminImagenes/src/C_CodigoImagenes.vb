@@ -200,9 +200,8 @@ Public Class C_CodigoImagenes
         'Si la validación es exitosa
         If Msj = "" Then
             Try
-                ' The value named as a database name is passed straight to SqlConnection, so it
-                ' must be a complete connection string.
-                Salida = str_NombreDataBase
+                ' C_strConexionSQL maps the database name to a complete connection string.
+                Salida = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
                 MyConection = New SqlClient.SqlConnection(Salida)
 
                 MyCommand = New SqlClient.SqlCommand("SP_SET_INSERT_TBL_CABECERO_HOME ", MyConection)

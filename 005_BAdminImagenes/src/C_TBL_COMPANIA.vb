@@ -48,7 +48,7 @@ Public Class C_TBL_COMPANIA
         str_Error = Validar_Datos_Insert_TBL_COMPANIA(pNombre, pUsuario)
         If str_Error = "" Then
             Try
-                str_cnx = str_NombreDataBase
+                str_cnx = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
                 Cnx = New SqlConnection(str_cnx)
                 Cmd = New SqlCommand("SP_SET_INSERT_TBL_COMPANIA ", Cnx)
                 Cmd.CommandType = CommandType.StoredProcedure

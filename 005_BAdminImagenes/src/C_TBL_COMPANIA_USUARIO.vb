@@ -66,7 +66,7 @@ Public Class C_TBL_COMPANIA_USUARIO
         If str_resultado = "" Then
             Try
 
-                str_conString = str_NombreDataBase
+                str_conString = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
                 sql_Conect = New SqlConnection(str_conString)
                 'Se prepara el comando a ejecutar indicando el SP a ejecutar
                 sql_Comand = New SqlCommand("SP_SET_INSERT_TBL_COMPANIA_USUARIO ", sql_Conect)

@@ -76,9 +76,8 @@ Public Class C_TBL_DETALLE_HOME
 
         If str_Validacion = "" Then
             Try
-                ' Unlike the other methods, insert passes str_NombreDataBase straight to
-                ' SqlConnection, so here the argument must be a full connection string.
-                Dim str_NombreConexion As String = str_NombreDataBase
+                ' Like the other methods, insert resolves the database name through C_strConexionSQL.
+                Dim str_NombreConexion As String = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
                 COLConexion = New SqlConnection(str_NombreConexion)
                 comand = New SqlCommand("SP_SET_INSERT_TBL_DETALLE_HOME ", COLConexion)
                 comand.CommandType = CommandType.StoredProcedure

@@ -67,7 +67,7 @@ Public Class C_TBL_IMAGES_HOME
             Try
                 ' --------------------------- Procedimiento SET Almacenado ---------------------
                 ' Conecta With Stored Procedure
-                str_ConnString = str_NombreDataBase
+                str_ConnString = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
                 SQLInsertP = New SqlConnection(str_ConnString)
 
                 ' Create SqlCommand Object

@@ -34,7 +34,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
 
         If str_resultado = "" Then
             Try
-                str_cadConexion = str_NombreDataBase
+                str_cadConexion = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
                 oCon = New SqlConnection(str_cadConexion)
                 oCmd = New SqlCommand("SP_SET_INSERT_TBL_PROMOCIONES_DEL_MES_SITIOS ", oCon) : oCmd.CommandType = CommandType.StoredProcedure
 
