@@ -2,8 +2,26 @@
 Module Program
 
     Sub Main()
+        EjemploEncuestas()
         EjemploHorarios()
         EjemploAdminImagenes()
+    End Sub
+
+    ' 003: record a survey answer with the answer to one question, then list the answers of a month.
+    Sub EjemploEncuestas()
+        Console.WriteLine("== 003 BEncuestas ==")
+        Const BD As String = "DB_AdminEvtato"
+        Dim respuestas As New B_Encuestas.C_ENCUESTA_RESPUESTAS
+        Dim idRespuesta = respuestas.F_SET_INSERT_TBL_ENCUESTA_RESPUESTAS("1", "PROMO10", "Diez por ciento en su proxima visita", "558833",
+            "ana@correo.com", "Ana Lopez", "2026-11-20", "2026-11-01", "2026-12-14", "2026-12-15", "2027-01-31", "ejemplo", BD)
+        Dim idPregunta = New B_Encuestas.C_TBL_ENCUESTA_PREGUNTA().F_SET_INSERT_TBL_ENCUESTA_PREGUNTA("1", "A", "B", "1", "1",
+            "Como califica su estancia", "1", "texto", "5", "1", "1", "ejemplo", BD)
+        Dim idDetalle = New B_Encuestas.C_TBL_ENCUESTA_RESPUESTAS_DET().F_SET_INSERT_TBL_ENCUESTA_RESPUESTAS_DET(idRespuesta, idPregunta, "Excelente", "ejemplo", BD)
+        Console.WriteLine("Respuesta id: " & idRespuesta & ", pregunta id: " & idPregunta & ", detalle id: " & idDetalle)
+        For Each fila As DataRow In respuestas.F_GET_ENCUESTA_RESPUESTAS_RANGOS_FECHAS("20261201", "20261231", "1").Tables(0).Rows
+            Console.WriteLine("  " & fila("TER_FECHA_ENCUESTA").ToString() & "  " & fila("TER_NOMBRE").ToString() & "  reservacion " &
+                              fila("TER_NUMERO_RESERVACION").ToString() & "  codigo " & fila("TER_CODIGO_PROMOCION").ToString())
+        Next
     End Sub
 
     ' 004: store a week's hours, a special range, and ask for the hours of two dates.
