@@ -5,6 +5,7 @@ Module Program
         EjemploEncuestas()
         EjemploHorarios()
         EjemploAdminImagenes()
+        EjemploFichaHistorica()
     End Sub
 
     ' 003: record a survey answer with the answer to one question, then list the answers of a month.
@@ -50,6 +51,18 @@ Module Program
         Dim leido = codigo.F_ObtenerFichaDetalle(idFicha, BD)
         Console.WriteLine("Cabecero id: " & idFicha & ", " & texto.Length & " caracteres guardados, " & leido.Length & " leidos, iguales: " & (leido = texto))
         Console.WriteLine("Inicio del texto: " & leido.Substring(0, 60))
+    End Sub
+
+    ' 006: a historical record kept as 50-character rows, rewritten with line breaks and read back.
+    Sub EjemploFichaHistorica()
+        Console.WriteLine("== 006 FichaHistorica2010 ==")
+        Const BD As String = "DB_AdminEvtato"
+        Dim ficha As New FichaHistorica2010.C_TBL_FICHAHISTORICA
+        Dim id = ficha.F_IngresarFicha("Huesped frecuente desde 2008; prefiere habitaciones altas con vista al mar/jardin.", "ejemplo", BD)
+        Console.WriteLine("Ficha id: " & id)
+        Console.WriteLine("Texto: " & ficha.F_ObtenerFichaDetalleAuxiliar(id, BD))
+        ficha.F_ActualizarFicha(id, "Huesped frecuente desde 2008." & vbLf & "Alergico a los mariscos.", "ejemplo", BD)
+        Console.WriteLine("Texto con <br>: " & ficha.F_ObtenerFichaDetalle(id, BD))
     End Sub
 
 End Module

@@ -98,12 +98,12 @@ Public Class C_TBL_FICHAHISTORICA
         pasado = 0
         esterminado = 50
 
-        sMsg = sTexto
         ' Each LF and CR becomes " ¬". The space gives the splitter a break point, and ¬ is turned
         ' into <br> on display. A CRLF pair yields " ¬ ¬", which shows as two breaks.
         ' F_IngresarFicha does not do this.
         sTexto = sTexto.Replace(Chr(10), " ¬")
         sTexto = sTexto.Replace(Chr(13), " ¬")
+        sMsg = sTexto
 
         While 1
             If sTexto.Length >= esterminado Then

@@ -4,8 +4,8 @@
 // - PRELOGIN is answered without encryption; LOGIN7's catalog selects the PostgreSQL database of
 //   that name in lower case.
 // - A batch "NAME 'v1', 'v2', ..." runs SELECT * FROM name($1, $2, ...) with the values as parameters.
-// - An RPC passes its input parameters by name (@PIN_X as pin_x => $n); each output parameter
-//   (@POU_X) is answered from the first returned row's column of the same name.
+// - An RPC passes its input parameters by name (@PIN_X as pin_x => $n) and returns the rows; each
+//   output parameter (@POU_X) is answered from the first row's column of the same name.
 // - A PostgreSQL error goes back as an ERROR token.
 using System.Net;
 using System.Net.Sockets;
@@ -303,12 +303,8 @@ sealed class TdsSession(TcpClient client, string pgBase)
             $"SELECT * FROM {proc}({string.Join(", ", inputs.Select((x, i) => $"{x.Name.TrimStart('@')} => ${i + 1}"))})", pg);
         foreach (var x in inputs) cmd.Parameters.Add(new NpgsqlParameter { Value = x.Value });
         var row = new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
-        using (var reader = cmd.ExecuteReader())
-        {
-            if (reader.Read())
-                for (int i = 0; i < reader.FieldCount; i++) row[reader.GetName(i)] = reader.GetValue(i);
-        }
         var t = new Tokens();
+        using (var reader = cmd.ExecuteReader()) WriteResult(t, reader, 0xFF, row);
         t.Byte(0x79); t.Int(0);
         foreach (var x in parameters.Where(x => x.Output))
         {
@@ -372,7 +368,8 @@ sealed class TdsSession(TcpClient client, string pgBase)
     }
 
     // COLMETADATA, ROWs and DONE for one result set.
-    static void WriteResult(Tokens t, NpgsqlDataReader reader)
+    // firstRow, when given, receives the first row's values by column name.
+    static void WriteResult(Tokens t, NpgsqlDataReader reader, byte doneToken = 0xFD, Dictionary<string, object> firstRow = null)
     {
         var schema = reader.GetColumnSchema();
         var kinds = new char[reader.FieldCount];
@@ -398,6 +395,7 @@ sealed class TdsSession(TcpClient client, string pgBase)
             for (int i = 0; i < reader.FieldCount; i++)
             {
                 object v = reader.GetValue(i);
+                if (rows == 1 && firstRow != null) firstRow[reader.GetName(i)] = v;
                 bool isNull = v is DBNull;
                 switch (kinds[i])
                 {
@@ -420,7 +418,7 @@ sealed class TdsSession(TcpClient client, string pgBase)
                 }
             }
         }
-        t.Done(0xFD, 0x0010, 0xC1, rows);
+        t.Done(doneToken, doneToken == 0xFD ? 0x0010 : 0x0011, 0xC1, rows);
     }
 }
 
