@@ -1,7 +1,9 @@
 #!/bin/bash
-# Installs what is missing, builds every part, starts PostgreSQL and the stand-ins, runs every test.
+# Installs what is missing, builds every part, starts PostgreSQL, the stand-ins and the web host,
+# and runs every test.
 set -e
 cd "$(dirname "$0")"
 bash services.sh
 dotnet build BackOffice.sln
+bash webhost.sh
 dotnet test tests/Tests.vbproj --no-build
