@@ -17,6 +17,7 @@ if [ -n "$need" ]; then
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
 fi
 dotnet build -v q 001_ActualizarPDFMenus/src >/dev/null
+dotnet build -v q 002_CaptchaWeb/example >/dev/null
 
 mkdir -p $RUN 001_ActualizarPDFMenus/menus
 [ -f $RUN/nginx.pid ] && kill "$(cat $RUN/nginx.pid)" 2>/dev/null || true
@@ -65,9 +66,12 @@ http {
   scgi_temp_path $RUN/scgi;
 CONF
 start_site menus 8081 001_ActualizarPDFMenus/src 001_ActualizarPDFMenus/menus
+start_site captcha 8082 002_CaptchaWeb/example 002_CaptchaWeb/example
+start_site captcha-service 8083 stubs/sw_Tbl_CodigoCaptcha stubs/sw_Tbl_CodigoCaptcha
 echo "}" >> $RUN/nginx.conf
 nginx -c $RUN/nginx.conf
-for port in 8081; do
-  for i in $(seq 60); do curl -sf -o /dev/null "http://127.0.0.1:$port/" && break; sleep 1; done
+for port in 8081 8082 8083; do
+  for i in $(seq 60); do curl -sf -o /dev/null "http://127.0.0.1:$port/$([ $port = 8083 ] && echo sw_Tbl_CodigoCaptcha.asmx)" && break; sleep 1; done
 done
-echo "001 menus page:  http://127.0.0.1:8081/Actualiza_Menu.aspx  (menu files in 001_ActualizarPDFMenus/menus)"
+echo "001 menus page:   http://127.0.0.1:8081/Actualiza_Menu.aspx  (menu files in 001_ActualizarPDFMenus/menus)"
+echo "002 captcha page: http://127.0.0.1:8082/Default.aspx  (logged attempts: stubs/sw_Tbl_CodigoCaptcha/App_Data/intentos.txt)"

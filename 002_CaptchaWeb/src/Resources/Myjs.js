@@ -1,0 +1,1 @@
+/* Script of the CaptchaWeb control: the help dialog and the buttons need no script. */
