@@ -11,7 +11,7 @@ if [ -n "$need" ]; then
   apt-get update -qq
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
 fi
-pg_ctlcluster 15 main start 2>/dev/null || true
+pg_ctlcluster $(pg_lsclusters -h | head -1 | cut -d" " -f1,2) start 2>/dev/null || true
 for i in $(seq 30); do pg_isready -q -h 127.0.0.1 && break; sleep 1; done
 su postgres -c "psql -q -c \"ALTER USER postgres PASSWORD 'postgres'\""
 su postgres -c "psql -q -c 'DROP DATABASE IF EXISTS db_adminevtato WITH (FORCE)' -c 'CREATE DATABASE db_adminevtato'"
