@@ -21,7 +21,6 @@ dotnet build -v q 002_CaptchaWeb/example >/dev/null
 
 mkdir -p $RUN 001_ActualizarPDFMenus/menus
 [ -f $RUN/nginx.pid ] && kill "$(cat $RUN/nginx.pid)" 2>/dev/null || true
-for f in $RUN/fastcgi-*.pid; do [ -f "$f" ] && kill "$(cat "$f")" 2>/dev/null || true; done
 sleep 1
 
 # The menu pages the 001 page relinks: created once, with a link to a first PDF.
@@ -33,8 +32,11 @@ for page in "Peninsula\\SISPENINSULA\\Documentos\\Menu-Desayunos" "Peninsula\\SI
 done
 
 start_site() { # name port app-folder working-folder
+  # Mono's server ignores SIGTERM: a running one on this socket is killed outright.
+  pkill -9 -f "fastcgi-mono-server4.exe .*/socket=tcp:127.0.0.1:$(( $2 + 1000 ))" || true
+  sleep 0.5
   (cd "$4" && nohup fastcgi-mono-server4 /applications=/:"$ROOT/$3" /socket=tcp:127.0.0.1:$(( $2 + 1000 )) \
-     > $RUN/fastcgi-$1.log 2>&1 & echo $! > $RUN/fastcgi-$1.pid)
+     > $RUN/fastcgi-$1.log 2>&1 &)
   cat >> $RUN/nginx.conf <<CONF
   server {
     listen 127.0.0.1:$2;
