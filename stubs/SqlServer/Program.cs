@@ -243,7 +243,7 @@ sealed class TdsSession(TcpClient client, string pgBase)
         return values;
     }
 
-    record Param(int Ordinal, string Name, bool Output, byte Type, int MaxLength, byte Precision, byte Scale, object Value);
+    record Param(int Ordinal, string Name, bool Output, byte Type, byte Precision, byte Scale, object Value);
 
     byte[] Rpc(byte[] m)
     {
@@ -259,12 +259,12 @@ sealed class TdsSession(TcpClient client, string pgBase)
             string name = Encoding.Unicode.GetString(m, p, len * 2); p += len * 2;
             bool output = (m[p++] & 0x01) != 0;
             byte type = m[p++];
-            int maxLength = 0; byte precision = 0, scale = 0;
+            byte precision = 0, scale = 0;
             object value;
             switch (type)
             {
                 case 0xE7: case 0xA7: case 0xEF: case 0xAF:
-                    maxLength = BitConverter.ToUInt16(m, p); p += 2 + 5;
+                    int maxLength = BitConverter.ToUInt16(m, p); p += 2 + 5;
                     var enc = type is 0xE7 or 0xEF ? Encoding.Unicode : Encoding.Latin1;
                     if (maxLength == 0xFFFF) value = ReadPlp(m, ref p, enc);
                     else
@@ -275,11 +275,12 @@ sealed class TdsSession(TcpClient client, string pgBase)
                     }
                     break;
                 case 0x6A: case 0x6C:
-                    maxLength = m[p++]; precision = m[p++]; scale = m[p++];
+                    p++; // length
+                    precision = m[p++]; scale = m[p++];
                     value = ReadDecimal(m, ref p, scale);
                     break;
                 case 0x26:
-                    maxLength = m[p++];
+                    p++; // length
                     int size = m[p++];
                     value = size switch
                     {
@@ -295,7 +296,7 @@ sealed class TdsSession(TcpClient client, string pgBase)
                     throw new FormatException($"Parameter {name}: TDS type 0x{type:X2} is not supported");
             }
             if (!Identifier.IsMatch(name.TrimStart('@'))) throw new FormatException($"Bad parameter name {name}");
-            parameters.Add(new Param(parameters.Count, name, output, type, maxLength, precision, scale, value));
+            parameters.Add(new Param(parameters.Count, name, output, type, precision, scale, value));
         }
         if (!Identifier.IsMatch(proc)) throw new FormatException($"Bad procedure name {proc}");
         var inputs = parameters.Where(x => !x.Output).ToList();
