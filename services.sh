@@ -3,14 +3,7 @@
 # stand-in (stubs/SqlServer) on 127.0.0.1:14330. Used by test.sh and the start commands.
 set -e
 cd "$(dirname "$0")"
-need=""
-for pkg in mono-complete postgresql; do
-  dpkg -s "$pkg" >/dev/null 2>&1 || need="$need $pkg"
-done
-if [ -n "$need" ]; then
-  apt-get update -qq
-  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
-fi
+bash install-missing.sh mono-complete postgresql
 pg_ctlcluster $(pg_lsclusters -h | head -1 | cut -d" " -f1,2) start 2>/dev/null || true
 for i in $(seq 30); do pg_isready -q -h 127.0.0.1 && break; sleep 1; done
 su postgres -c "psql -q -c \"ALTER USER postgres PASSWORD 'postgres'\""

@@ -8,14 +8,7 @@ set -e
 cd "$(dirname "$0")"
 ROOT=$PWD
 RUN=/tmp/backoffice-web
-need=""
-for pkg in mono-complete nginx mono-fastcgi-server4; do
-  dpkg -s "$pkg" >/dev/null 2>&1 || need="$need $pkg"
-done
-if [ -n "$need" ]; then
-  apt-get update -qq
-  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
-fi
+bash install-missing.sh mono-complete nginx mono-fastcgi-server4
 dotnet build -v q 001_ActualizarPDFMenus/src >/dev/null
 dotnet build -v q 002_CaptchaWeb/example >/dev/null
 
@@ -32,10 +25,11 @@ for page in "Peninsula\\SISPENINSULA\\Documentos\\Menu-Desayunos" "Peninsula\\SI
 done
 
 start_site() { # name port app-folder working-folder
+  local fastcgi=$(( $2 + 1000 ))
   # Mono's server ignores SIGTERM: a running one on this socket is killed outright.
-  pkill -9 -f "fastcgi-mono-server4.exe .*/socket=tcp:127.0.0.1:$(( $2 + 1000 ))" || true
+  pkill -9 -f "fastcgi-mono-server4.exe .*/socket=tcp:127.0.0.1:$fastcgi" || true
   sleep 0.5
-  (cd "$4" && nohup fastcgi-mono-server4 /applications=/:"$ROOT/$3" /socket=tcp:127.0.0.1:$(( $2 + 1000 )) \
+  (cd "$4" && nohup fastcgi-mono-server4 /applications=/:"$ROOT/$3" /socket=tcp:127.0.0.1:$fastcgi \
      > $RUN/fastcgi-$1.log 2>&1 &)
   cat >> $RUN/nginx.conf <<CONF
   server {
@@ -47,7 +41,7 @@ start_site() { # name port app-folder working-folder
       fastcgi_param SCRIPT_FILENAME \$document_root\$fastcgi_script_name;
       fastcgi_param PATH_INFO "";
       fastcgi_index Default.aspx;
-      fastcgi_pass 127.0.0.1:$(( $2 + 1000 ));
+      fastcgi_pass 127.0.0.1:$fastcgi;
     }
   }
 CONF
@@ -72,8 +66,8 @@ start_site captcha 8082 002_CaptchaWeb/example 002_CaptchaWeb/example
 start_site captcha-service 8083 stubs/sw_Tbl_CodigoCaptcha stubs/sw_Tbl_CodigoCaptcha
 echo "}" >> $RUN/nginx.conf
 nginx -c $RUN/nginx.conf
-for port in 8081 8082 8083; do
-  for i in $(seq 60); do curl -sf -o /dev/null "http://127.0.0.1:$port/$([ $port = 8083 ] && echo sw_Tbl_CodigoCaptcha.asmx)" && break; sleep 1; done
+for url in 8081/ 8082/ 8083/sw_Tbl_CodigoCaptcha.asmx; do
+  for i in $(seq 60); do curl -sf -o /dev/null "http://127.0.0.1:$url" && break; sleep 1; done
 done
 echo "001 menus page:   http://127.0.0.1:8081/Actualiza_Menu.aspx  (menu files in 001_ActualizarPDFMenus/menus)"
 echo "002 captcha page: http://127.0.0.1:8082/Default.aspx  (logged attempts: stubs/sw_Tbl_CodigoCaptcha/App_Data/intentos.txt)"
