@@ -195,7 +195,7 @@ sealed class TdsSession(TcpClient client, string pgBase)
     {
         int start = SkipHeaders(m);
         string sql = Encoding.Unicode.GetString(m, start, m.Length - start).Trim();
-        var match = Regex.Match(sql, @"^(?:EXEC(?:UTE)?\s+)?([A-Za-z_][A-Za-z0-9_]*)\s*(.*)$", RegexOptions.Singleline | RegexOptions.IgnoreCase);
+        var match = Regex.Match(sql, @"^([A-Za-z_][A-Za-z0-9_]*)\s*(.*)$", RegexOptions.Singleline);
         if (!match.Success) throw new FormatException($"Not a procedure call: {sql}");
         var values = ParseArguments(match.Groups[2].Value);
         var names = Enumerable.Range(1, values.Count).Select(i => $"${i}");
@@ -206,41 +206,13 @@ sealed class TdsSession(TcpClient client, string pgBase)
         return t.ToArray();
     }
 
+    static readonly Regex Arguments = new(@"^(?:\s*'((?:[^']|'')*)'\s*(?:,|$))*$", RegexOptions.Singleline);
+
     static List<object> ParseArguments(string text)
     {
-        var values = new List<object>();
-        int i = 0;
-        while (i < text.Length)
-        {
-            if (char.IsWhiteSpace(text[i]) || text[i] == ',') { i++; continue; }
-            if (text[i] == '\'' || (char.ToUpperInvariant(text[i]) == 'N' && i + 1 < text.Length && text[i + 1] == '\''))
-            {
-                if (text[i] != '\'') i++;
-                var sb = new StringBuilder();
-                i++;
-                while (true)
-                {
-                    if (i >= text.Length) throw new FormatException("Unclosed quotation mark");
-                    if (text[i] == '\'')
-                    {
-                        if (i + 1 < text.Length && text[i + 1] == '\'') { sb.Append('\''); i += 2; continue; }
-                        i++;
-                        break;
-                    }
-                    sb.Append(text[i++]);
-                }
-                values.Add(sb.ToString());
-            }
-            else
-            {
-                int end = text.IndexOf(',', i);
-                if (end < 0) end = text.Length;
-                string bare = text[i..end].Trim();
-                values.Add(bare.Equals("NULL", StringComparison.OrdinalIgnoreCase) ? DBNull.Value : bare);
-                i = end;
-            }
-        }
-        return values;
+        var match = Arguments.Match(text);
+        if (!match.Success) throw new FormatException($"Arguments are not of the form 'v1', 'v2': {text}");
+        return match.Groups[1].Captures.Select(c => (object)c.Value.Replace("''", "'")).ToList();
     }
 
     record Param(int Ordinal, string Name, bool Output, byte Type, byte Precision, byte Scale, object Value);
