@@ -149,10 +149,7 @@ sealed class TdsSession(TcpClient client, string pgBase)
         }
         catch (Exception e)
         {
-            var failed = new Tokens();
-            failed.Error(18456, $"Login failed: {e.Message}");
-            failed.Done(0xFD, 0x0002, 0, 0);
-            return failed.ToArray();
+            return Error($"Login failed: {e.Message}", 18456);
         }
         var t = new Tokens();
         t.Byte(0xAD);
@@ -180,10 +177,10 @@ sealed class TdsSession(TcpClient client, string pgBase)
         }
     }
 
-    static byte[] Error(string message)
+    static byte[] Error(string message, int number = 50000)
     {
         var t = new Tokens();
-        t.Error(50000, message);
+        t.Error(number, message);
         t.Done(0xFD, 0x0002, 0, 0);
         return t.ToArray();
     }
