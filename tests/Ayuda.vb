@@ -14,4 +14,14 @@ Friend Module Ayuda
         Return Assert.Single(ds.Tables(0).Rows.Cast(Of DataRow))
     End Function
 
+    ''' <summary>
+    ''' Repeats an insert that the database refuses more times than the test pool (Max Pool Size in
+    ''' app.config) holds: each try must still bring back the database's error, not a pool timeout.
+    ''' </summary>
+    Sub FallaSinRetenerConexion(ByVal insertar As Func(Of String))
+        For i = 1 To 20
+            Assert.Contains("foreign key", insertar())
+        Next
+    End Sub
+
 End Module

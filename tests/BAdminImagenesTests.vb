@@ -66,6 +66,7 @@ Public Class BAdminImagenesTests
         Assert.Equal("tres", Fila(d.F_GET_TBL_DETALLE_HOME(id, ficha, "T", "2", BD))("Codigo"))
         d.F_SET_DELETE_TBL_DETALLE_HOME(ficha, BD)
         Assert.Empty(d.F_GET_TBL_DETALLE_HOME("T", ficha, "T", "T", BD).Tables(0).Rows)
+        FallaSinRetenerConexion(Function() d.F_SET_INSERT_TBL_DETALLE_HOME("999999", "dos", "prueba", BD))
     End Sub
 
     <Fact>
@@ -96,6 +97,7 @@ Public Class BAdminImagenesTests
         c.F_SET_UPDATE_STS_TBL_PROMOCIONES_DEL_MES_SITIOS(id, "baja", "2", BD)
         c.F_SET_UPDATE_TBL_PROMOCIONES_DEL_MES_SITIOS_POSICION(id, "9", "orden", BD)
         Assert.Equal("orden", Fila(c.F_GET_TBL_PROMOCIONES_DEL_MES_SITIOS(id, "T", "T", "T", "T", "T", "9", "2", BD))("USUREG"))
+        FallaSinRetenerConexion(Function() c.F_SET_INSERT_TBL_PROMOCIONES_DEL_MES_SITIOS("1", "999999", "promo.jpg", "promo_cont.jpg", "Diciembre", "1", "prueba", BD))
     End Sub
 
     <Fact>

@@ -41,6 +41,10 @@ Public Class BEncuestasTests
 
         Assert.Equal("PROMO10", Fila(c.F_GET_OBTIENE_CODIGO("112233", "1", BD))("TER_CODIGO_PROMOCION"))
         Assert.Empty(c.F_GET_OBTIENE_CODIGO("112233", "2", BD).Tables(0).Rows)
+
+        ' Survey 9 does not exist.
+        FallaSinRetenerConexion(Function() c.F_SET_INSERT_TBL_ENCUESTA_RESPUESTAS("9", "PROMO10", "Diez por ciento", "123456",
+            "ana@correo.com", "Ana Lopez", "2026-11-20", "2026-11-01", "2026-12-10", "2026-12-01", "2026-12-31", "prueba", BD))
     End Sub
 
     <Fact>
@@ -65,6 +69,7 @@ Public Class BEncuestasTests
         Assert.Equal("Volveria con nosotros", r("TRP_TITULO_PREGUNTA"))
         c.F_SET_UPDATE_STS_TBL_ENCUESTA_PREGUNTA(id, "baja", "2", BD)
         Assert.Equal("baja", Fila(c.F_GET_TBL_ENCUESTA_PREGUNTA(id, "T", "T", "T", "T", "T", "T", "T", "T", "T", "T", "T", "2", BD))("TRP_USUARIOREGISTRO"))
+        FallaSinRetenerConexion(Function() c.F_SET_INSERT_TBL_ENCUESTA_PREGUNTA("9", "A", "B", "1", "1", "Como fue su estancia", "1", "texto", "5", "1", "1", "prueba", BD))
     End Sub
 
     <Fact>
@@ -108,8 +113,7 @@ Public Class BEncuestasTests
 
     <Fact>
     Public Sub ErrorDeBaseDeDatos_InsertDeDetalleSinRespuesta()
-        Dim r = New C_TBL_ENCUESTA_RESPUESTAS_DET().F_SET_INSERT_TBL_ENCUESTA_RESPUESTAS_DET("999999", "999999", "Buena", "prueba", BD)
-        Assert.Contains("foreign key", r)
+        FallaSinRetenerConexion(Function() New C_TBL_ENCUESTA_RESPUESTAS_DET().F_SET_INSERT_TBL_ENCUESTA_RESPUESTAS_DET("999999", "999999", "Buena", "prueba", BD))
     End Sub
 
 End Class

@@ -85,9 +85,7 @@ Public Class BProgramacionHorariosTests
     <Fact>
     Public Sub ErrorDeBaseDeDatos_RegresaMensaje()
         ' A date range id that does not exist breaks the foreign key: the insert returns the error text.
-        Dim r = New C_TBL_Horario_Programar().F_SET_INSERT_TBL_Horario_Programar("999999", "2|", "08:00", "12:00", "prueba")
-        Assert.False(IsNumeric(r))
-        Assert.Contains("foreign key", r)
+        FallaSinRetenerConexion(Function() New C_TBL_Horario_Programar().F_SET_INSERT_TBL_Horario_Programar("999999", "2|", "08:00", "12:00", "prueba"))
     End Sub
 
 End Class

@@ -259,6 +259,8 @@ Public Class C_ENCUESTA_RESPUESTAS
                 ' caller receives it in the same slot as a successful id.
                 Me.str_mensaje = ex.Message
                 Return Me.str_mensaje
+            Finally
+                CN_Conexion.Close()
             End Try
         End If
 

@@ -130,6 +130,8 @@ Public Class C_TBL_ENCUESTA_FOLIOS
                 ' The exception text is returned in the place of an id, so a failed insert yields
                 ' a string that is not a number.
                 Return str_mensaje
+            Finally
+                cnx.Close()
             End Try
         Else
             Return str_ValidacionDatos

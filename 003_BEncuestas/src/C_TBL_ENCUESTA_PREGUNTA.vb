@@ -202,6 +202,8 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 ' The exception text takes the place of the number. It is not numeric, which is
                 ' how callers tell it from a new ID.
                 Return str_mensaje
+            Finally
+                cn_Conect.Close()
             End Try
         Else
             Return str_ValidacionEntradas

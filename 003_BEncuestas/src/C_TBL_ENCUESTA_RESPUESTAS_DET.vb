@@ -91,6 +91,8 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                 ' Only the message text is kept; the exception type and stack are dropped.
                 str_mensaje = ex.Message
                 Return str_mensaje
+            Finally
+                conexionSQL.Close()
             End Try
         Else
             Return str_resultadoExec

@@ -100,6 +100,8 @@ Public Class C_TBL_Fechas_Programar
                 ' On failure the exception text is returned in place of an id.
                 str_mensaje = ex.Message
                 Return str_mensaje
+            Finally
+                vl_conn.Close()
             End Try
 
         Else

@@ -76,6 +76,8 @@ Public Class C_TBL_Horario_Default
             Catch ex As Exception
                 str_mensaje = ex.Message
                 Return str_mensaje
+            Finally
+                sqlConexion.Close()
             End Try
         Else
             Return str_Validacion

@@ -193,6 +193,8 @@ Public Class C_TBL_Horario_Programar
                 str_mensaje = ex.Message
                 sResultado = str_mensaje
                 Return sResultado
+            Finally
+                oConexion.Close()
             End Try
         Else
             sResultado = sMensaje

@@ -243,6 +243,8 @@ Public Class C_CodigoImagenes
             Catch ex As Exception
                 str_mensaje = ex.Message
                 Return str_mensaje
+            Finally
+                MyConection.Close()
             End Try
         Else
             Return Msj

@@ -78,6 +78,8 @@ Public Class C_TBL_COMPANIA
             Catch ex As Exception
                 str_mensaje = ex.Message
                 Return str_mensaje
+            Finally
+                Cnx.Close()
             End Try
         Else
             Return str_Error

@@ -132,6 +132,8 @@ Public Class C_TBL_COMPANIA_USUARIO
 
                 Return str_mensaje
 
+            Finally
+                sql_Conect.Close()
             End Try
         Else
             Return str_resultado

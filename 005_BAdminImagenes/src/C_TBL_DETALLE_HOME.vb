@@ -122,6 +122,8 @@ Public Class C_TBL_DETALLE_HOME
             Catch ex As Exception
                 str_mensaje = ex.Message
                 Return str_mensaje
+            Finally
+                COLConexion.Close()
             End Try
         Else
             Return str_Validacion

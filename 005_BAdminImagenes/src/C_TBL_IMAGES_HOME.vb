@@ -119,6 +119,8 @@ Public Class C_TBL_IMAGES_HOME
             Catch ex As Exception
                 str_mensaje = ex.Message()
                 F_SET_INSERT_TBL_IMAGES_HOME_COMPANIA = str_mensaje
+            Finally
+                SQLInsertP.Close()
             End Try
 
         Else

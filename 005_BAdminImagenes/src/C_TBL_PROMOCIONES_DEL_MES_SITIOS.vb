@@ -58,6 +58,8 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
             Catch ex As Exception
                 str_mensaje = ex.Message
                 Return str_mensaje
+            Finally
+                oCon.Close()
             End Try
         Else
             Return str_resultado

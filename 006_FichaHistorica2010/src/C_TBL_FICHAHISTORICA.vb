@@ -261,6 +261,8 @@ Public Class C_TBL_FICHAHISTORICA
             Catch e As Exception
                 str_mensaje = e.Message
                 Return str_mensaje
+            Finally
+                lSqlC_Cnn.Close()
             End Try
         Else
             Return "Tipo de Dato Incorrecto"
