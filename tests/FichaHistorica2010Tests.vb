@@ -40,6 +40,8 @@ Public Class FichaHistorica2010Tests
         Dim ficha = c.F_IngresarFicha("nota", "prueba", BD)
         c.F_ActualizarFicha(ficha, "uno" & vbLf & "dos", "editor", BD)
         Assert.Equal("uno <br>dos", c.F_ObtenerFichaDetalle(ficha, BD))
+        c.F_ActualizarFicha(ficha, "<b>Cliente</b> & familia" & vbLf & "ok", "editor", BD)
+        Assert.Equal("&lt;b&gt;Cliente&lt;/b&gt; &amp; familia <br>ok", c.F_ObtenerFichaDetalle(ficha, BD))
     End Sub
 
     <Fact>

@@ -156,8 +156,8 @@ Public Class C_TBL_FICHAHISTORICA
     End Function
 
     ''' <summary>
-    ''' Joins every detail row in the order the dataset returns them and converts the ¬ markers into
-    ''' HTML line breaks.
+    ''' Joins every detail row in the order the dataset returns them, encodes the text for HTML, so
+    ''' that stored markup shows as text, and converts the ¬ markers into HTML line breaks.
     ''' </summary>
     Public Function F_ObtenerFichaDetalle(ByVal sID_Ficha As String, ByVal pDataBase As String) As String
         Dim dts As New DataSet
@@ -170,7 +170,7 @@ Public Class C_TBL_FICHAHISTORICA
             result = result + dts.Tables(0).Rows(i)("DETALLE")
             i = i + 1
         End While
-        Return result.Replace("¬", "<br>")
+        Return System.Net.WebUtility.HtmlEncode(result).Replace(System.Net.WebUtility.HtmlEncode("¬"), "<br>")
     End Function
 
     ''' <summary>
