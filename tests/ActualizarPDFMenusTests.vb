@@ -32,7 +32,7 @@ Public Class ActualizarPDFMenusTests
     End Function
 
     Private Sub PreparaHtml(ByVal archivo As String)
-        File.WriteAllText(Path.Combine(Carpeta, archivo & ".html"), "<html><body><a href=""Documentos/Menu-20130710.pdf"">Menu</a></body></html>")
+        File.WriteAllText(Path.Combine(Carpeta, archivo & ".html"), "<html><body>" & vbLf & "<a href=""Documentos/Menu-20130710.pdf"">Menu</a>" & vbLf & "</body></html>" & vbLf)
         File.Delete(Path.Combine(Carpeta, archivo & "-" & Hoy & ".html"))
     End Sub
 
@@ -41,6 +41,8 @@ Public Class ActualizarPDFMenusTests
         Assert.True(File.Exists(Path.Combine(Carpeta, sitio & pdf)), pdf)
         Assert.Contains("Documentos/Menu-20130710.pdf", File.ReadAllText(Path.Combine(Carpeta, html & "-" & Hoy & ".html")))
         Assert.Contains("<a href=""Documentos/" & pdf & """>Menu</a>", File.ReadAllText(Path.Combine(Carpeta, html & ".html")))
+        ' The page keeps its lines: only the PDF's name changes.
+        Assert.Equal(File.ReadAllText(Path.Combine(Carpeta, html & "-" & Hoy & ".html")).Replace("Menu-20130710.pdf", pdf), File.ReadAllText(Path.Combine(Carpeta, html & ".html")))
     End Sub
 
     <Fact>

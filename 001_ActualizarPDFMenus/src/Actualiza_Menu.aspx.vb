@@ -71,7 +71,7 @@ Partial Public Class Actualiza_Menu
             sLinea = oLector.ReadLine()
 
             If Not sLinea Is Nothing Then
-                sTextoHtml = sTextoHtml + sLinea
+                sTextoHtml = sTextoHtml + sLinea + Environment.NewLine
             End If
 
         Loop Until sLinea Is Nothing
@@ -91,13 +91,14 @@ Partial Public Class Actualiza_Menu
 
         '---------------------------------------------------------------
         'Resguardar el html actual y crear uno nuevo con el nombre anterior del archivo.
-        Rename(sRutaHTML, sRutaNewHTML)
+        'Si ya se subio el menu hoy, se conserva el resguardo del dia.
+        If Not File.Exists(sRutaNewHTML) Then Rename(sRutaHTML, sRutaNewHTML)
 
         Dim oEscritor As StreamWriter
 
         oEscritor = New StreamWriter(sRutaHTML)
 
-        oEscritor.WriteLine(sTextoHtmlNuevo)
+        oEscritor.Write(sTextoHtmlNuevo)
 
         oEscritor.Close()
 
