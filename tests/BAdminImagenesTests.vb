@@ -39,7 +39,8 @@ Public Class BAdminImagenesTests
         Dim compania = NuevaCompania("Hotel Codigo")
         Dim ci As New C_CodigoImagenes
         Dim texto = String.Join(" ", Enumerable.Range(1, 700).Select(Function(i) "<img id='" & i & "'>"))
-        Dim ficha = ci.F_IngresarFicha(compania, "HOME", texto, "prueba", BD)
+        Const Seccion As String = "HOME-PORTADA-TEMPORADA-ALTA"
+        Dim ficha = ci.F_IngresarFicha(compania, Seccion, texto, "prueba", BD)
         Assert.True(IsNumeric(ficha), ficha)
         Dim detalle = New C_TBL_DETALLE_HOME().F_GET_TBL_DETALLE_HOME("T", ficha, "T", "T", BD).Tables(0).Rows
         Assert.Equal(CInt(Math.Ceiling(texto.Length / 2000)), detalle.Count)
@@ -50,7 +51,7 @@ Public Class BAdminImagenesTests
         Assert.Equal(ficha, ci.F_ActualizarFicha(ficha, nuevo, "editor", BD))
         Assert.Equal(nuevo, ci.F_ObtenerFichaDetalle(ficha, BD))
 
-        Assert.Equal("HOME", Fila(ci.F_GET_TBL_CABECERO_HOME(ficha, compania, "HOME", "1", BD))("Id_Seccion"))
+        Assert.Equal(Seccion, Fila(ci.F_GET_TBL_CABECERO_HOME(ficha, compania, Seccion, "1", BD))("Id_Seccion"))
         ci.F_SET_UPDATE_STS_TBL_CABECERO_HOME(ficha, "baja", "2", BD)
         Assert.Equal("baja", Fila(ci.F_GET_TBL_CABECERO_HOME(ficha, "T", "T", "2", BD))("Usuario"))
     End Sub

@@ -213,7 +213,7 @@ Public Class C_CodigoImagenes
                 MyParameter.Value = pId_Compania
                 MyCommand.Parameters.Add(MyParameter)
 
-                MyParameter = New SqlClient.SqlParameter("@PIN_Id_Seccion", SqlDbType.NVarChar, 20)
+                MyParameter = New SqlClient.SqlParameter("@PIN_Id_Seccion", SqlDbType.NVarChar, 2000)
                 MyParameter.Direction = ParameterDirection.Input
                 MyParameter.Value = pId_Seccion
                 MyCommand.Parameters.Add(MyParameter)
