@@ -311,9 +311,8 @@ Public Class C_ENCUESTA_RESPUESTAS
             End If
 
             If pID_ENCUESTA <> "T" Then
-                ' A dot counts only after the first character: "1.5" is flagged, ".5" is not by
-                ' this check.
-                If pID_ENCUESTA.IndexOf(".", 0) > 0 Then
+                ' A dot anywhere counts: "1.5" and ".5" are both flagged.
+                If pID_ENCUESTA.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pID_ENCUESTA, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -666,7 +665,7 @@ Public Class C_ENCUESTA_RESPUESTAS
         Try
 
             ' The answer id follows the same whole-number rules as pID_ENCUESTA: non-blank,
-            ' numeric, not "0", not negative, no dot after the first character.
+            ' numeric, not "0", not negative, no dot.
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS = "" Or pID_ENCUESTA_RESPUESTAS = " " Then
                     str_mensaje = str_mensaje & "El campo: pID_ENCUESTA_RESPUESTAS, no acepta valor blanco o espacio. <br>"
@@ -692,7 +691,7 @@ Public Class C_ENCUESTA_RESPUESTAS
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
-                If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -722,7 +721,7 @@ Public Class C_ENCUESTA_RESPUESTAS
             End If
 
             If pID_ENCUESTA <> "T" Then
-                If pID_ENCUESTA.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pID_ENCUESTA, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -999,7 +998,7 @@ Public Class C_ENCUESTA_RESPUESTAS
             End If
 
             If pTER_STATUS <> "T" Then
-                If pTER_STATUS.IndexOf(".", 0) > 0 Then
+                If pTER_STATUS.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTER_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1050,7 +1049,7 @@ Public Class C_ENCUESTA_RESPUESTAS
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
-                If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1080,7 +1079,7 @@ Public Class C_ENCUESTA_RESPUESTAS
             End If
 
             If pID_ENCUESTA <> "T" Then
-                If pID_ENCUESTA.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pID_ENCUESTA, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1354,7 +1353,7 @@ Public Class C_ENCUESTA_RESPUESTAS
             End If
 
             If pTER_STATUS <> "T" Then
-                If pTER_STATUS.IndexOf(".", 0) > 0 Then
+                If pTER_STATUS.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTER_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1404,7 +1403,7 @@ Public Class C_ENCUESTA_RESPUESTAS
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
-                If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1458,10 +1457,10 @@ Public Class C_ENCUESTA_RESPUESTAS
                 End If
             End If
 
-            ' "1.0" fails this check because its dot is after the first character, even though its
-            ' value is a whole number.
+            ' "1.0" fails this check because it holds a dot, even though its value is a whole
+            ' number.
             If pTER_STATUS <> "T" Then
-                If pTER_STATUS.IndexOf(".", 0) > 0 Then
+                If pTER_STATUS.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTER_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If

@@ -247,7 +247,7 @@ Public Class C_TBL_ENCUESTA_FOLIOS
             If Not pID_ENCUESTA_FOLIOS = "T" Then
                 ' In "12.5" the dot is at index 2, so the value is rejected. Together with the
                 ' checks above, the id must be a positive whole number such as "17".
-                If pID_ENCUESTA_FOLIOS.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_FOLIOS.IndexOf(".", 0) >= 0 Then
                     str_Resultado += "El campo: pID_ENCUESTA_FOLIOS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -317,7 +317,7 @@ Public Class C_TBL_ENCUESTA_FOLIOS
                 End If
             End If
             If Not pTEF_STATUS = "T" Then
-                If pTEF_STATUS.IndexOf(".", 0) > 0 Then
+                If pTEF_STATUS.IndexOf(".", 0) >= 0 Then
                     str_Resultado += "El campo: pTEF_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -449,7 +449,7 @@ Public Class C_TBL_ENCUESTA_FOLIOS
                 End If
             End If
             If Not pID_ENCUESTA_FOLIOS = "T" Then
-                If pID_ENCUESTA_FOLIOS.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_FOLIOS.IndexOf(".", 0) >= 0 Then
                     str_Resultado += "El campo: pID_ENCUESTA_FOLIOS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -512,7 +512,7 @@ Public Class C_TBL_ENCUESTA_FOLIOS
                 End If
             End If
             If Not pTEF_STATUS = "T" Then
-                If pTEF_STATUS.IndexOf(".", 0) > 0 Then
+                If pTEF_STATUS.IndexOf(".", 0) >= 0 Then
                     str_Resultado += "El campo: pTEF_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -555,7 +555,7 @@ Public Class C_TBL_ENCUESTA_FOLIOS
                 End If
             End If
             If Not pID_ENCUESTA_FOLIOS = "T" Then
-                If pID_ENCUESTA_FOLIOS.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_FOLIOS.IndexOf(".", 0) >= 0 Then
                     str_Resultado += "El campo: pID_ENCUESTA_FOLIOS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -606,7 +606,7 @@ Public Class C_TBL_ENCUESTA_FOLIOS
                 End If
             End If
             If Not pTEF_STATUS = "T" Then
-                If pTEF_STATUS.IndexOf(".", 0) > 0 Then
+                If pTEF_STATUS.IndexOf(".", 0) >= 0 Then
                     str_Resultado += "El campo: pTEF_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If

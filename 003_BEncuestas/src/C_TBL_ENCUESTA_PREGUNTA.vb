@@ -303,8 +303,8 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
-                ' Any '.' after the first character counts as a decimal point, so "1." fails here.
-                If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) > 0 Then
+                ' Any '.' counts as a decimal point, so "1." and ".5" fail here.
+                If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -329,7 +329,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pID_ENCUESTA <> "T" Then
-                If pID_ENCUESTA.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pID_ENCUESTA, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -402,7 +402,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_NUMERO_PREGUNTA <> "T" Then
-                If pTRP_NUMERO_PREGUNTA.IndexOf(".", 0) > 0 Then
+                If pTRP_NUMERO_PREGUNTA.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_NUMERO_PREGUNTA, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -427,7 +427,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_POSICION <> "T" Then
-                If pTRP_POSICION.IndexOf(".", 0) > 0 Then
+                If pTRP_POSICION.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_POSICION, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -476,7 +476,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_CAJA_TEXTO <> "T" Then
-                If pTRP_CAJA_TEXTO.IndexOf(".", 0) > 0 Then
+                If pTRP_CAJA_TEXTO.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_CAJA_TEXTO, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -524,7 +524,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_NIVEL_SATISFACION <> "T" Then
-                If pTRP_NIVEL_SATISFACION.IndexOf(".", 0) > 0 Then
+                If pTRP_NIVEL_SATISFACION.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_NIVEL_SATISFACION, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -549,7 +549,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_LISTADO_OPCIONES <> "T" Then
-                If pTRP_LISTADO_OPCIONES.IndexOf(".", 0) > 0 Then
+                If pTRP_LISTADO_OPCIONES.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_LISTADO_OPCIONES, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -574,7 +574,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_ORIGEN <> "T" Then
-                If pTRP_ORIGEN.IndexOf(".", 0) > 0 Then
+                If pTRP_ORIGEN.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_ORIGEN, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -601,7 +601,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_STATUS <> "T" Then
-                If pTRP_STATUS.IndexOf(".", 0) > 0 Then
+                If pTRP_STATUS.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -643,7 +643,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pID_ENCUESTA <> "T" Then
-                If pID_ENCUESTA.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pID_ENCUESTA, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -708,7 +708,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_NUMERO_PREGUNTA <> "T" Then
-                If pTRP_NUMERO_PREGUNTA.IndexOf(".", 0) > 0 Then
+                If pTRP_NUMERO_PREGUNTA.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_NUMERO_PREGUNTA, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -733,7 +733,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_POSICION <> "T" Then
-                If pTRP_POSICION.IndexOf(".", 0) > 0 Then
+                If pTRP_POSICION.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_POSICION, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -778,7 +778,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_CAJA_TEXTO <> "T" Then
-                If pTRP_CAJA_TEXTO.IndexOf(".", 0) > 0 Then
+                If pTRP_CAJA_TEXTO.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_CAJA_TEXTO, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -823,7 +823,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_NIVEL_SATISFACION <> "T" Then
-                If pTRP_NIVEL_SATISFACION.IndexOf(".", 0) > 0 Then
+                If pTRP_NIVEL_SATISFACION.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_NIVEL_SATISFACION, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -848,7 +848,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_LISTADO_OPCIONES <> "T" Then
-                If pTRP_LISTADO_OPCIONES.IndexOf(".", 0) > 0 Then
+                If pTRP_LISTADO_OPCIONES.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_LISTADO_OPCIONES, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -873,7 +873,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_ORIGEN <> "T" Then
-                If pTRP_ORIGEN.IndexOf(".", 0) > 0 Then
+                If pTRP_ORIGEN.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_ORIGEN, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -936,7 +936,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
-                If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -961,7 +961,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pID_ENCUESTA <> "T" Then
-                If pID_ENCUESTA.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pID_ENCUESTA, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1026,7 +1026,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_NUMERO_PREGUNTA <> "T" Then
-                If pTRP_NUMERO_PREGUNTA.IndexOf(".", 0) > 0 Then
+                If pTRP_NUMERO_PREGUNTA.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_NUMERO_PREGUNTA, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1051,7 +1051,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_POSICION <> "T" Then
-                If pTRP_POSICION.IndexOf(".", 0) > 0 Then
+                If pTRP_POSICION.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_POSICION, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1096,7 +1096,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_CAJA_TEXTO <> "T" Then
-                If pTRP_CAJA_TEXTO.IndexOf(".", 0) > 0 Then
+                If pTRP_CAJA_TEXTO.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_CAJA_TEXTO, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1141,7 +1141,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_NIVEL_SATISFACION <> "T" Then
-                If pTRP_NIVEL_SATISFACION.IndexOf(".", 0) > 0 Then
+                If pTRP_NIVEL_SATISFACION.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_NIVEL_SATISFACION, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1166,7 +1166,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_LISTADO_OPCIONES <> "T" Then
-                If pTRP_LISTADO_OPCIONES.IndexOf(".", 0) > 0 Then
+                If pTRP_LISTADO_OPCIONES.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_LISTADO_OPCIONES, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1191,7 +1191,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_ORIGEN <> "T" Then
-                If pTRP_ORIGEN.IndexOf(".", 0) > 0 Then
+                If pTRP_ORIGEN.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_ORIGEN, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1218,7 +1218,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_STATUS <> "T" Then
-                If pTRP_STATUS.IndexOf(".", 0) > 0 Then
+                If pTRP_STATUS.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1258,7 +1258,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
-                If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1305,7 +1305,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 End If
             End If
             If pTRP_STATUS <> "T" Then
-                If pTRP_STATUS.IndexOf(".", 0) > 0 Then
+                If pTRP_STATUS.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pTRP_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If

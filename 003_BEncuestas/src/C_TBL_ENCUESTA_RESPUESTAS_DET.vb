@@ -148,8 +148,8 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
-                ' Flags a dot after the first character, for example "12.5".
-                If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) > 0 Then
+                ' Flags any dot, for example "12.5" or ".5".
+                If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) >= 0 Then
                     str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -180,7 +180,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
-                If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) >= 0 Then
                     str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -407,7 +407,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
-                If pID_ENCUESTA_RESPUESTAS_DET.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_RESPUESTAS_DET.IndexOf(".", 0) >= 0 Then
                     str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -438,7 +438,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
-                If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) >= 0 Then
                     str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -469,7 +469,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
-                If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) >= 0 Then
                     str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -527,7 +527,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             End If
 
             If pTERD_STATUS <> "T" Then
-                If pTERD_STATUS.IndexOf(".", 0) > 0 Then
+                If pTERD_STATUS.IndexOf(".", 0) >= 0 Then
                     str_Fila += "El campo: pTERD_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -558,7 +558,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS_DET = "" Or pID_ENCUESTA_RESPUESTAS_DET = " " Then
                     ' The detail id follows the same five rules as the other ids: not blank,
-                    ' numeric, not "0", not negative and no dot after the first character.
+                    ' numeric, not "0", not negative and no dot.
                     str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no acepta valor blanco o espacio. <br>"
                 End If
             End If
@@ -582,7 +582,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
-                If pID_ENCUESTA_RESPUESTAS_DET.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_RESPUESTAS_DET.IndexOf(".", 0) >= 0 Then
                     str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -613,7 +613,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
-                If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) >= 0 Then
                     str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -644,7 +644,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
-                If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) >= 0 Then
                     str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -696,7 +696,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             End If
 
             If pTERD_STATUS <> "T" Then
-                If pTERD_STATUS.IndexOf(".", 0) > 0 Then
+                If pTERD_STATUS.IndexOf(".", 0) >= 0 Then
                     str_Fila += "El campo: pTERD_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -746,7 +746,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
-                If pID_ENCUESTA_RESPUESTAS_DET.IndexOf(".", 0) > 0 Then
+                If pID_ENCUESTA_RESPUESTAS_DET.IndexOf(".", 0) >= 0 Then
                     str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -803,7 +803,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             End If
 
             If pTERD_STATUS <> "T" Then
-                If pTERD_STATUS.IndexOf(".", 0) > 0 Then
+                If pTERD_STATUS.IndexOf(".", 0) >= 0 Then
                     str_Fila += "El campo: pTERD_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If

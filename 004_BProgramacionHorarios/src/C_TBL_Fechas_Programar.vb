@@ -201,8 +201,8 @@ Public Class C_TBL_Fechas_Programar
                 End If
             End If
             If pIdx_Fechas_Programar <> "T" Then
-                ' Flags a dot after the first character: "12.5" has IndexOf 2 and is reported.
-                If pIdx_Fechas_Programar.IndexOf(".", 0) > 0 Then
+                ' Flags any dot: "12.5" has IndexOf 2 and ".5" IndexOf 0, and both are reported.
+                If pIdx_Fechas_Programar.IndexOf(".", 0) >= 0 Then
                     vl_Mensaje_Validacion = vl_Mensaje_Validacion & "El campo: pIdx_Fechas_Programar, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -254,7 +254,7 @@ Public Class C_TBL_Fechas_Programar
                 End If
             End If
             If pFP_Status <> "T" Then
-                If pFP_Status.IndexOf(".", 0) > 0 Then
+                If pFP_Status.IndexOf(".", 0) >= 0 Then
                     vl_Mensaje_Validacion = vl_Mensaje_Validacion & "El campo: pFP_Status, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -355,7 +355,7 @@ Public Class C_TBL_Fechas_Programar
                 End If
             End If
             If pIdx_Fechas_Programar <> "T" Then
-                If pIdx_Fechas_Programar.IndexOf(".", 0) > 0 Then
+                If pIdx_Fechas_Programar.IndexOf(".", 0) >= 0 Then
                     vl_Mensaje_Validacion = vl_Mensaje_Validacion & "El campo: pIdx_Fechas_Programar, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -403,7 +403,7 @@ Public Class C_TBL_Fechas_Programar
                 End If
             End If
             If pFP_Status <> "T" Then
-                If pFP_Status.IndexOf(".", 0) > 0 Then
+                If pFP_Status.IndexOf(".", 0) >= 0 Then
                     vl_Mensaje_Validacion = vl_Mensaje_Validacion & "El campo: pFP_Status, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -443,7 +443,7 @@ Public Class C_TBL_Fechas_Programar
                 End If
             End If
             If pIdx_Fechas_Programar <> "T" Then
-                If pIdx_Fechas_Programar.IndexOf(".", 0) > 0 Then
+                If pIdx_Fechas_Programar.IndexOf(".", 0) >= 0 Then
                     vl_Mensaje_Validacion = vl_Mensaje_Validacion & "El campo: pIdx_Fechas_Programar, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -485,7 +485,7 @@ Public Class C_TBL_Fechas_Programar
                 End If
             End If
             If pFP_Status <> "T" Then
-                If pFP_Status.IndexOf(".", 0) > 0 Then
+                If pFP_Status.IndexOf(".", 0) >= 0 Then
                     vl_Mensaje_Validacion = vl_Mensaje_Validacion & "El campo: pFP_Status, no se aceptan valores decimales. <br>"
                 End If
             End If

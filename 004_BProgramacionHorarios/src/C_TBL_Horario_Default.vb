@@ -148,7 +148,7 @@ Public Class C_TBL_Horario_Default
                 End If
             End If
             If pIdx_Horario_Default <> "T" Then
-                If pIdx_Horario_Default.IndexOf(".", 0) > 0 Then
+                If pIdx_Horario_Default.IndexOf(".", 0) >= 0 Then
                     str_Mensaje = str_Mensaje + "El campo: pIdx_Horario_Default, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -206,7 +206,7 @@ Public Class C_TBL_Horario_Default
                 End If
             End If
             If pHD_Status <> "T" Then
-                If pHD_Status.IndexOf(".", 0) > 0 Then
+                If pHD_Status.IndexOf(".", 0) >= 0 Then
                     str_Mensaje = str_Mensaje + "El campo: pHD_Status, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -304,7 +304,7 @@ Public Class C_TBL_Horario_Default
                 End If
             End If
             If pIdx_Horario_Default <> "T" Then
-                If pIdx_Horario_Default.IndexOf(".", 0) > 0 Then
+                If pIdx_Horario_Default.IndexOf(".", 0) >= 0 Then
                     str_Mensaje = str_Mensaje + "El campo: pIdx_Horario_Default, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -362,7 +362,7 @@ Public Class C_TBL_Horario_Default
                 End If
             End If
             If pHD_Status <> "T" Then
-                If pHD_Status.IndexOf(".", 0) > 0 Then
+                If pHD_Status.IndexOf(".", 0) >= 0 Then
                     str_Mensaje = str_Mensaje + "El campo: pHD_Status, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -401,7 +401,7 @@ Public Class C_TBL_Horario_Default
                 End If
             End If
             If pIdx_Horario_Default <> "T" Then
-                If pIdx_Horario_Default.IndexOf(".", 0) > 0 Then
+                If pIdx_Horario_Default.IndexOf(".", 0) >= 0 Then
                     str_Mensaje = str_Mensaje + "El campo: pIdx_Horario_Default, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -435,7 +435,7 @@ Public Class C_TBL_Horario_Default
                 End If
             End If
             If pHD_Status <> "T" Then
-                If pHD_Status.IndexOf(".", 0) > 0 Then
+                If pHD_Status.IndexOf(".", 0) >= 0 Then
                     str_Mensaje = str_Mensaje + "El campo: pHD_Status, no se aceptan valores decimales. <br>"
                 End If
             End If

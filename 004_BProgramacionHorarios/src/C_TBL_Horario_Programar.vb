@@ -302,9 +302,8 @@ Public Class C_TBL_Horario_Programar
                 End If
             End If
             If pIdx_Horario_Programar <> "T" Then
-                ' A '.' at position 0 is not counted, since the test is greater than zero; '1.5'
-                ' is reported.
-                If pIdx_Horario_Programar.IndexOf(".", 0) > 0 Then
+                ' A '.' counts at any position, 0 included: '1.5' and '.5' are reported.
+                If pIdx_Horario_Programar.IndexOf(".", 0) >= 0 Then
                     sMensaje = sMensaje & "El campo: pIdx_Horario_Programar, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -325,7 +324,7 @@ Public Class C_TBL_Horario_Programar
                 End If
             End If
             If pIdx_Fechas_Programar <> "T" Then
-                If pIdx_Fechas_Programar.IndexOf(".", 0) > 0 Then
+                If pIdx_Fechas_Programar.IndexOf(".", 0) >= 0 Then
                     sMensaje = sMensaje & "El campo: pIdx_Fechas_Programar, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -382,7 +381,7 @@ Public Class C_TBL_Horario_Programar
                 End If
             End If
             If pHP_Status <> "T" Then
-                If pHP_Status.IndexOf(".", 0) > 0 Then
+                If pHP_Status.IndexOf(".", 0) >= 0 Then
                     sMensaje = sMensaje & "El campo: pHP_Status, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -425,7 +424,7 @@ Public Class C_TBL_Horario_Programar
                 End If
             End If
             If pIdx_Fechas_Programar <> "T" Then
-                If pIdx_Fechas_Programar.IndexOf(".", 0) > 0 Then
+                If pIdx_Fechas_Programar.IndexOf(".", 0) >= 0 Then
                     sMensaje = sMensaje & "El campo: pIdx_Fechas_Programar, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -524,7 +523,7 @@ Public Class C_TBL_Horario_Programar
                 End If
             End If
             If pIdx_Horario_Programar <> "T" Then
-                If pIdx_Horario_Programar.IndexOf(".", 0) > 0 Then
+                If pIdx_Horario_Programar.IndexOf(".", 0) >= 0 Then
                     sMensaje = sMensaje & "El campo: pIdx_Horario_Programar, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -545,7 +544,7 @@ Public Class C_TBL_Horario_Programar
                 End If
             End If
             If pIdx_Fechas_Programar <> "T" Then
-                If pIdx_Fechas_Programar.IndexOf(".", 0) > 0 Then
+                If pIdx_Fechas_Programar.IndexOf(".", 0) >= 0 Then
                     sMensaje = sMensaje & "El campo: pIdx_Fechas_Programar, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -599,7 +598,7 @@ Public Class C_TBL_Horario_Programar
                 End If
             End If
             If pHP_Status <> "T" Then
-                If pHP_Status.IndexOf(".", 0) > 0 Then
+                If pHP_Status.IndexOf(".", 0) >= 0 Then
                     sMensaje = sMensaje & "El campo: pHP_Status, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -644,7 +643,7 @@ Public Class C_TBL_Horario_Programar
                 End If
             End If
             If pIdx_Horario_Programar <> "T" Then
-                If pIdx_Horario_Programar.IndexOf(".", 0) > 0 Then
+                If pIdx_Horario_Programar.IndexOf(".", 0) >= 0 Then
                     sMensaje = sMensaje & "El campo: pIdx_Horario_Programar, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -681,7 +680,7 @@ Public Class C_TBL_Horario_Programar
                 End If
             End If
             If pHP_Status <> "T" Then
-                If pHP_Status.IndexOf(".", 0) > 0 Then
+                If pHP_Status.IndexOf(".", 0) >= 0 Then
                     sMensaje = sMensaje & "El campo: pHP_Status, no se aceptan valores decimales. <br>"
                 End If
             End If

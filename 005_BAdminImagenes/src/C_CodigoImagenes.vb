@@ -379,8 +379,8 @@ Public Class C_CodigoImagenes
             End If
 
             If pId_CabeceroHome <> "T" Then
-                ' The test is > 0, so it flags a "." only after the first character.
-                If pId_CabeceroHome.IndexOf(".", 0) > 0 Then str_sal_Validacion_Get_TBL_CABECERO_HOME &= "El campo: pId_CabeceroHome, no se aceptan valores decimales. <br>"
+                ' The test is >= 0, so it flags a "." anywhere, the first character included.
+                If pId_CabeceroHome.IndexOf(".", 0) >= 0 Then str_sal_Validacion_Get_TBL_CABECERO_HOME &= "El campo: pId_CabeceroHome, no se aceptan valores decimales. <br>"
             End If
 
             If pId_Compania <> "T" Then
@@ -400,7 +400,7 @@ Public Class C_CodigoImagenes
             End If
 
             If pId_Compania <> "T" Then
-                If pId_Compania.IndexOf(".", 0) > 0 Then str_sal_Validacion_Get_TBL_CABECERO_HOME &= "El campo: pId_Compania, no se aceptan valores decimales. <br>"
+                If pId_Compania.IndexOf(".", 0) >= 0 Then str_sal_Validacion_Get_TBL_CABECERO_HOME &= "El campo: pId_Compania, no se aceptan valores decimales. <br>"
             End If
 
             If pId_Seccion <> "T" Then
@@ -435,7 +435,7 @@ Public Class C_CodigoImagenes
             End If
 
             If pStatus <> "T" Then
-                If pStatus.IndexOf(".", 0) > 0 Then str_sal_Validacion_Get_TBL_CABECERO_HOME &= "El campo: pStatus, no se aceptan valores decimales. <br>"
+                If pStatus.IndexOf(".", 0) >= 0 Then str_sal_Validacion_Get_TBL_CABECERO_HOME &= "El campo: pStatus, no se aceptan valores decimales. <br>"
             End If
 
             ' An empty result means no check failed.
@@ -492,7 +492,7 @@ Public Class C_CodigoImagenes
             End If
 
             If pId_Compania <> "T" Then
-                If pId_Compania.IndexOf(".", 0) > 0 Then str_sal_Validacion_Insert_TBL_CABECERO_HOME &= "El campo: pId_Compania, no se aceptan valores decimales. <br>"
+                If pId_Compania.IndexOf(".", 0) >= 0 Then str_sal_Validacion_Insert_TBL_CABECERO_HOME &= "El campo: pId_Compania, no se aceptan valores decimales. <br>"
             End If
 
             If pId_Seccion <> "T" Then
@@ -579,7 +579,7 @@ Public Class C_CodigoImagenes
             End If
 
             If pId_CabeceroHome <> "T" Then
-                If pId_CabeceroHome.IndexOf(".", 0) > 0 Then str_sal_Validacion_Update_sq_tblCabeceroHome &= "El campo: pId_CabeceroHome, no se aceptan valores decimales. <br>"
+                If pId_CabeceroHome.IndexOf(".", 0) >= 0 Then str_sal_Validacion_Update_sq_tblCabeceroHome &= "El campo: pId_CabeceroHome, no se aceptan valores decimales. <br>"
             End If
 
             If pId_Compania <> "T" Then
@@ -599,7 +599,7 @@ Public Class C_CodigoImagenes
             End If
 
             If pId_Compania <> "T" Then
-                If pId_Compania.IndexOf(".", 0) > 0 Then str_sal_Validacion_Update_sq_tblCabeceroHome &= "El campo: pId_Compania, no se aceptan valores decimales. <br>"
+                If pId_Compania.IndexOf(".", 0) >= 0 Then str_sal_Validacion_Update_sq_tblCabeceroHome &= "El campo: pId_Compania, no se aceptan valores decimales. <br>"
             End If
 
             If pId_Seccion <> "T" Then
@@ -631,7 +631,7 @@ Public Class C_CodigoImagenes
             End If
 
             If pStatus <> "T" Then
-                If pStatus.IndexOf(".", 0) > 0 Then str_sal_Validacion_Update_sq_tblCabeceroHome &= "El campo: pStatus, no se aceptan valores decimales. <br>"
+                If pStatus.IndexOf(".", 0) >= 0 Then str_sal_Validacion_Update_sq_tblCabeceroHome &= "El campo: pStatus, no se aceptan valores decimales. <br>"
             End If
 
             Return str_sal_Validacion_Update_sq_tblCabeceroHome
@@ -681,7 +681,7 @@ Public Class C_CodigoImagenes
             End If
 
             If pId_CabeceroHome <> "T" Then
-                If pId_CabeceroHome.IndexOf(".", 0) > 0 Then str_sal_Validacion_Update_sq_tblCabeceroHome &= "El campo: pId_CabeceroHome, no se aceptan valores decimales. <br>"
+                If pId_CabeceroHome.IndexOf(".", 0) >= 0 Then str_sal_Validacion_Update_sq_tblCabeceroHome &= "El campo: pId_CabeceroHome, no se aceptan valores decimales. <br>"
             End If
 
             If pUsuario <> "T" Then
@@ -717,7 +717,7 @@ Public Class C_CodigoImagenes
             End If
 
             If pStatus <> "T" Then
-                If pStatus.IndexOf(".", 0) > 0 Then str_sal_Validacion_Update_sq_tblCabeceroHome &= "El campo: pStatus, no se aceptan valores decimales. <br>"
+                If pStatus.IndexOf(".", 0) >= 0 Then str_sal_Validacion_Update_sq_tblCabeceroHome &= "El campo: pStatus, no se aceptan valores decimales. <br>"
             End If
 
             ' An empty result means the status update may run.

@@ -168,7 +168,7 @@ Public Class C_TBL_COMPANIA
                 End If
             End If
             If Not pId_Compania = "T" Then
-                If (pId_Compania.IndexOf(".", 0) > 0) Then
+                If (pId_Compania.IndexOf(".", 0) >= 0) Then
                     str_Error = str_Error & "El campo: pId_Compania, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -314,7 +314,7 @@ Public Class C_TBL_COMPANIA
                 End If
             End If
             If Not pId_Compania = "T" Then
-                If (pId_Compania.IndexOf(".", 0) > 0) Then
+                If (pId_Compania.IndexOf(".", 0) >= 0) Then
                     str_Error = str_Error & "El campo: pId_Compania, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -400,7 +400,7 @@ Public Class C_TBL_COMPANIA
                 End If
             End If
             If Not pId_Compania = "T" Then
-                If (pId_Compania.IndexOf(".", 0) > 0) Then
+                If (pId_Compania.IndexOf(".", 0) >= 0) Then
                     str_Error = str_Error & "El campo: pId_Compania, no se aceptan valores decimales. <br>"
                 End If
             End If

@@ -249,7 +249,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             End If
 
             If pId_Compania_Usuario <> "T" Then
-                If pId_Compania_Usuario.IndexOf(".", 0) > 0 Then
+                If pId_Compania_Usuario.IndexOf(".", 0) >= 0 Then
                     str_result &= "El campo: pId_Compania_Usuario, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -279,7 +279,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             End If
 
             If pId_Usuario <> "T" Then
-                If pId_Usuario.IndexOf(".", 0) > 0 Then
+                If pId_Usuario.IndexOf(".", 0) >= 0 Then
                     str_result &= "El campo: pId_Usuario, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -309,7 +309,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             End If
 
             If pId_Compania <> "T" Then
-                If pId_Compania.IndexOf(".", 0) > 0 Then
+                If pId_Compania.IndexOf(".", 0) >= 0 Then
                     str_result &= "El campo: pId_Compania, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -339,7 +339,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             End If
 
             If pStatus <> "T" Then
-                If pStatus.IndexOf(".", 0) > 0 Then
+                If pStatus.IndexOf(".", 0) >= 0 Then
                     str_result &= "El campo: pStatus, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -388,7 +388,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             End If
 
             If pId_Usuario <> "T" Then
-                If pId_Usuario.IndexOf(".", 0) > 0 Then
+                If pId_Usuario.IndexOf(".", 0) >= 0 Then
                     str_result &= "El campo: pId_Usuario, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -418,7 +418,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             End If
 
             If pId_Compania <> "T" Then
-                If pId_Compania.IndexOf(".", 0) > 0 Then
+                If pId_Compania.IndexOf(".", 0) >= 0 Then
                     str_result &= "El campo: pId_Compania, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -493,7 +493,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             End If
 
             If pId_Compania_Usuario <> "T" Then
-                If pId_Compania_Usuario.IndexOf(".", 0) > 0 Then
+                If pId_Compania_Usuario.IndexOf(".", 0) >= 0 Then
                     str_result &= "El campo: pId_Compania_Usuario, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -523,7 +523,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             End If
 
             If pId_Usuario <> "T" Then
-                If pId_Usuario.IndexOf(".", 0) > 0 Then
+                If pId_Usuario.IndexOf(".", 0) >= 0 Then
                     str_result &= "El campo: pId_Usuario, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -553,7 +553,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             End If
 
             If pId_Compania <> "T" Then
-                If pId_Compania.IndexOf(".", 0) > 0 Then
+                If pId_Compania.IndexOf(".", 0) >= 0 Then
                     str_result &= "El campo: pId_Compania, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -583,7 +583,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             End If
 
             If pStatus <> "T" Then
-                If pStatus.IndexOf(".", 0) > 0 Then
+                If pStatus.IndexOf(".", 0) >= 0 Then
                     str_result &= "El campo: pStatus, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -631,7 +631,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             End If
 
             If pId_Compania_Usuario <> "T" Then
-                If pId_Compania_Usuario.IndexOf(".", 0) > 0 Then
+                If pId_Compania_Usuario.IndexOf(".", 0) >= 0 Then
                     str_result &= "El campo: pId_Compania_Usuario, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -687,7 +687,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             End If
 
             If pStatus <> "T" Then
-                If pStatus.IndexOf(".", 0) > 0 Then
+                If pStatus.IndexOf(".", 0) >= 0 Then
                     str_result &= "El campo: pStatus, no se aceptan valores decimales. <br>"
                 End If
             End If

@@ -229,9 +229,9 @@ Public Class C_TBL_DETALLE_HOME
                 End If
             End If
             If pId_DetalleHome <> "T" Then
-                ' A decimal point is flagged only after the first character. For "12.5", IndexOf
-                ' returns 2, so the value is rejected.
-                If pId_DetalleHome.IndexOf(".", 0) > 0 Then
+                ' A decimal point is flagged anywhere. For "12.5" IndexOf returns 2 and for ".5"
+                ' it returns 0, so both values are rejected.
+                If pId_DetalleHome.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pId_DetalleHome, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -257,7 +257,7 @@ Public Class C_TBL_DETALLE_HOME
                 End If
             End If
             If pId_CabeceroHome <> "T" Then
-                If pId_CabeceroHome.IndexOf(".", 0) > 0 Then
+                If pId_CabeceroHome.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pId_CabeceroHome, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -309,7 +309,7 @@ Public Class C_TBL_DETALLE_HOME
                 End If
             End If
             If pStatus <> "T" Then
-                If pStatus.IndexOf(".", 0) > 0 Then
+                If pStatus.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pStatus, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -348,7 +348,7 @@ Public Class C_TBL_DETALLE_HOME
                 End If
             End If
             If pId_CabeceroHome <> "T" Then
-                If pId_CabeceroHome.IndexOf(".", 0) > 0 Then
+                If pId_CabeceroHome.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pId_CabeceroHome, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -434,7 +434,7 @@ Public Class C_TBL_DETALLE_HOME
                 End If
             End If
             If pId_DetalleHome <> "T" Then
-                If pId_DetalleHome.IndexOf(".", 0) > 0 Then
+                If pId_DetalleHome.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pId_DetalleHome, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -460,7 +460,7 @@ Public Class C_TBL_DETALLE_HOME
                 End If
             End If
             If pId_CabeceroHome <> "T" Then
-                If pId_CabeceroHome.IndexOf(".", 0) > 0 Then
+                If pId_CabeceroHome.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pId_CabeceroHome, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -508,7 +508,7 @@ Public Class C_TBL_DETALLE_HOME
                 End If
             End If
             If pStatus <> "T" Then
-                If pStatus.IndexOf(".", 0) > 0 Then
+                If pStatus.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pStatus, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -546,7 +546,7 @@ Public Class C_TBL_DETALLE_HOME
                 End If
             End If
             If pId_DetalleHome <> "T" Then
-                If pId_DetalleHome.IndexOf(".", 0) > 0 Then
+                If pId_DetalleHome.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pId_DetalleHome, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -597,7 +597,7 @@ Public Class C_TBL_DETALLE_HOME
                 End If
             End If
             If pStatus <> "T" Then
-                If pStatus.IndexOf(".", 0) > 0 Then
+                If pStatus.IndexOf(".", 0) >= 0 Then
                     str_mensaje = str_mensaje & "El campo: pStatus, no se aceptan valores decimales. <br>"
                 End If
             End If

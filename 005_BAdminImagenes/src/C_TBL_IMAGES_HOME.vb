@@ -250,7 +250,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pID_IMAGE_HOME <> "T" Then
-                If pID_IMAGE_HOME.IndexOf(".", 0) > 0 Then
+                If pID_IMAGE_HOME.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pID_IMAGE_HOME, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -322,7 +322,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pId_Compania <> "T" Then
-                If pId_Compania.IndexOf(".", 0) > 0 Then
+                If pId_Compania.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pId_Compania, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -361,7 +361,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pPosicion <> "T" Then
-                If pPosicion.IndexOf(".", 0) > 0 Then
+                If pPosicion.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pPosicion, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -400,7 +400,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pSTATUS <> "T" Then
-                If pSTATUS.IndexOf(".", 0) > 0 Then
+                If pSTATUS.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pSTATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -492,7 +492,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pId_Compania <> "T" Then
-                If pId_Compania.IndexOf(".", 0) > 0 Then
+                If pId_Compania.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pId_Compania, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -531,7 +531,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pPosicion <> "T" Then
-                If pPosicion.IndexOf(".", 0) > 0 Then
+                If pPosicion.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pPosicion, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -625,7 +625,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pID_IMAGE_HOME <> "T" Then
-                If pID_IMAGE_HOME.IndexOf(".", 0) > 0 Then
+                If pID_IMAGE_HOME.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pID_IMAGE_HOME, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -697,7 +697,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pId_Compania <> "T" Then
-                If pId_Compania.IndexOf(".", 0) > 0 Then
+                If pId_Compania.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pId_Compania, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -736,7 +736,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pPosicion <> "T" Then
-                If pPosicion.IndexOf(".", 0) > 0 Then
+                If pPosicion.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pPosicion, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -775,7 +775,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pSTATUS <> "T" Then
-                If pSTATUS.IndexOf(".", 0) > 0 Then
+                If pSTATUS.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pSTATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -833,7 +833,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pID_IMAGE_HOME <> "T" Then
-                If pID_IMAGE_HOME.IndexOf(".", 0) > 0 Then
+                If pID_IMAGE_HOME.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pID_IMAGE_HOME, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -905,7 +905,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pSTATUS <> "T" Then
-                If pSTATUS.IndexOf(".", 0) > 0 Then
+                If pSTATUS.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pSTATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -996,7 +996,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pID_IMAGE_HOME <> "T" Then
-                If pID_IMAGE_HOME.IndexOf(".", 0) > 0 Then
+                If pID_IMAGE_HOME.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pID_IMAGE_HOME, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1035,7 +1035,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pId_Compania <> "T" Then
-                If pId_Compania.IndexOf(".", 0) > 0 Then
+                If pId_Compania.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pId_Compania, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -1074,7 +1074,7 @@ Public Class C_TBL_IMAGES_HOME
             End If
 
             If pPosicion <> "T" Then
-                If pPosicion.IndexOf(".", 0) > 0 Then
+                If pPosicion.IndexOf(".", 0) >= 0 Then
                     str_validacion = str_validacion & "El campo: pPosicion, no se aceptan valores decimales. <br>"
                 End If
             End If

@@ -134,7 +134,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pID_PROMOCION <> "T" Then
-                If pID_PROMOCION.IndexOf(".", 0) > 0 Then
+                If pID_PROMOCION.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pID_PROMOCION, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -151,7 +151,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pID_DETALLEHOME <> "T" Then
-                If pID_DETALLEHOME.IndexOf(".", 0) > 0 Then
+                If pID_DETALLEHOME.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pID_DETALLEHOME, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -178,7 +178,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pID_COMPANIA <> "T" Then
-                If pID_COMPANIA.IndexOf(".", 0) > 0 Then
+                If pID_COMPANIA.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pID_COMPANIA, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -271,7 +271,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pP_POSICION <> "T" Then
-                If pP_POSICION.IndexOf(".", 0) > 0 Then
+                If pP_POSICION.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pP_POSICION, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -298,7 +298,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pSTATUS <> "T" Then
-                If pSTATUS.IndexOf(".", 0) > 0 Then
+                If pSTATUS.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pSTATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -327,7 +327,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pID_DETALLEHOME <> "T" Then
-                If pID_DETALLEHOME.IndexOf(".", 0) > 0 Then
+                If pID_DETALLEHOME.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pID_DETALLEHOME, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -354,7 +354,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pID_COMPANIA <> "T" Then
-                If pID_COMPANIA.IndexOf(".", 0) > 0 Then
+                If pID_COMPANIA.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pID_COMPANIA, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -442,7 +442,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pP_POSICION <> "T" Then
-                If pP_POSICION.IndexOf(".", 0) > 0 Then
+                If pP_POSICION.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pP_POSICION, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -503,7 +503,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pID_PROMOCION <> "T" Then
-                If pID_PROMOCION.IndexOf(".", 0) > 0 Then
+                If pID_PROMOCION.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pID_PROMOCION, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -520,7 +520,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pID_DETALLEHOME <> "T" Then
-                If pID_DETALLEHOME.IndexOf(".", 0) > 0 Then
+                If pID_DETALLEHOME.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pID_DETALLEHOME, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -547,7 +547,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pID_COMPANIA <> "T" Then
-                If pID_COMPANIA.IndexOf(".", 0) > 0 Then
+                If pID_COMPANIA.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pID_COMPANIA, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -635,7 +635,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pP_POSICION <> "T" Then
-                If pP_POSICION.IndexOf(".", 0) > 0 Then
+                If pP_POSICION.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pP_POSICION, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -662,7 +662,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pSTATUS <> "T" Then
-                If pSTATUS.IndexOf(".", 0) > 0 Then
+                If pSTATUS.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pSTATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -701,7 +701,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pID_PROMOCION <> "T" Then
-                If pID_PROMOCION.IndexOf(".", 0) > 0 Then
+                If pID_PROMOCION.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pID_PROMOCION, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -750,7 +750,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pSTATUS <> "T" Then
-                If pSTATUS.IndexOf(".", 0) > 0 Then
+                If pSTATUS.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pSTATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -814,7 +814,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pID_PROMOCION <> "T" Then
-                If pID_PROMOCION.IndexOf(".", 0) > 0 Then
+                If pID_PROMOCION.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pID_PROMOCION, no se aceptan valores decimales. <br>"
                 End If
             End If
@@ -841,7 +841,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 End If
             End If
             If pP_POSICION <> "T" Then
-                If pP_POSICION.IndexOf(".", 0) > 0 Then
+                If pP_POSICION.IndexOf(".", 0) >= 0 Then
                     str_cadValida = str_cadValida + "El campo: pP_POSICION, no se aceptan valores decimales. <br>"
                 End If
             End If

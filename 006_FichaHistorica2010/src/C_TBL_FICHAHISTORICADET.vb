@@ -107,7 +107,7 @@ Public Class C_TBL_FICHAHISTORICADET
             If Not IsNumeric(pValor) Then str_mensaje &= "El campo: " & str_Campo & ", solo se aceptan valores númericos. <br>"
             If pValor = "0" Then str_mensaje &= "El campo: " & str_Campo & ", no acepta valor CERO (0). <br>"
             If Val(pValor) < 0 Then str_mensaje &= "El campo: " & str_Campo & ", no se aceptan valores negativos. <br>"
-            If pValor.IndexOf(".", 0) > 0 Then str_mensaje &= "El campo: " & str_Campo & ", no se aceptan valores decimales. <br>"
+            If pValor.IndexOf(".", 0) >= 0 Then str_mensaje &= "El campo: " & str_Campo & ", no se aceptan valores decimales. <br>"
         End If
         Return str_mensaje
     End Function
