@@ -39,10 +39,12 @@ Public Class ActualizarPDFMenusTests
     Private Sub RevisaRelink(ByVal sitio As String, ByVal html As String, ByVal pdf As String)
         html = sitio & html
         Assert.True(File.Exists(Path.Combine(Carpeta, sitio & pdf)), pdf)
-        Assert.Contains("Documentos/Menu-20130710.pdf", File.ReadAllText(Path.Combine(Carpeta, html & "-" & Hoy & ".html")))
-        Assert.Contains("<a href=""Documentos/" & pdf & """>Menu</a>", File.ReadAllText(Path.Combine(Carpeta, html & ".html")))
+        Dim respaldo = File.ReadAllText(Path.Combine(Carpeta, html & "-" & Hoy & ".html"))
+        Dim pagina = File.ReadAllText(Path.Combine(Carpeta, html & ".html"))
+        Assert.Contains("Documentos/Menu-20130710.pdf", respaldo)
+        Assert.Contains("<a href=""Documentos/" & pdf & """>Menu</a>", pagina)
         ' The page keeps its lines: only the PDF's name changes.
-        Assert.Equal(File.ReadAllText(Path.Combine(Carpeta, html & "-" & Hoy & ".html")).Replace("Menu-20130710.pdf", pdf), File.ReadAllText(Path.Combine(Carpeta, html & ".html")))
+        Assert.Equal(respaldo.Replace("Menu-20130710.pdf", pdf), pagina)
     End Sub
 
     <Fact>
