@@ -559,7 +559,7 @@ Public Class C_ENCUESTA_RESPUESTAS
             ' Every field reaches .Length or .IndexOf, so a Nothing argument throws. This Catch
             ' then returns only that exception's text and drops the messages gathered before it.
             ' The result is still non-empty, so the caller still treats it as a failure.
-            str_mensaje = ex.Message.ToString
+            str_mensaje = ex.Message
             Return str_mensaje
         End Try
     End Function
@@ -1009,7 +1009,7 @@ Public Class C_ENCUESTA_RESPUESTAS
         Catch ex As Exception
             ' A Nothing argument throws at its .Length or .IndexOf call. Only that exception text
             ' is returned, replacing any earlier messages.
-            str_mensaje = ex.Message.ToString
+            str_mensaje = ex.Message
             Return str_mensaje
         End Try
     End Function
@@ -1364,7 +1364,7 @@ Public Class C_ENCUESTA_RESPUESTAS
         Catch ex As Exception
             ' An exception from a Nothing argument replaces the gathered messages with its own
             ' text.
-            str_mensaje = ex.Message.ToString
+            str_mensaje = ex.Message
             Return str_mensaje
         End Try
     End Function
@@ -1471,7 +1471,7 @@ Public Class C_ENCUESTA_RESPUESTAS
         Catch ex As Exception
             ' A Nothing argument ends here with only the exception text, which still counts as a
             ' failure for the caller.
-            str_mensaje = ex.Message.ToString
+            str_mensaje = ex.Message
             Return str_mensaje
         End Try
     End Function

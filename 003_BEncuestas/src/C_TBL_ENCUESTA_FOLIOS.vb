@@ -328,7 +328,7 @@ Public Class C_TBL_ENCUESTA_FOLIOS
             ' Any exception replaces the messages gathered so far with its own text. A Nothing
             ' field reaching IndexOf or Length is one example. The result is still non-empty, so
             ' the caller treats it as a failure.
-            str_Resultado = ex.Message.ToString
+            str_Resultado = ex.Message
             Return str_Resultado
         End Try
     End Function
@@ -409,7 +409,7 @@ Public Class C_TBL_ENCUESTA_FOLIOS
             Return str_Resultado
             '
         Catch ex As Exception
-            str_Resultado = ex.Message.ToString
+            str_Resultado = ex.Message
             Return str_Resultado
         End Try
     End Function
@@ -520,7 +520,7 @@ Public Class C_TBL_ENCUESTA_FOLIOS
             Return str_Resultado
             '
         Catch ex As Exception
-            str_Resultado = ex.Message.ToString
+            str_Resultado = ex.Message
             Return str_Resultado
         End Try
     End Function
@@ -614,7 +614,7 @@ Public Class C_TBL_ENCUESTA_FOLIOS
             Return str_Resultado
             '
         Catch ex As Exception
-            str_Resultado = ex.Message.ToString
+            str_Resultado = ex.Message
             Return str_Resultado
         End Try
     End Function

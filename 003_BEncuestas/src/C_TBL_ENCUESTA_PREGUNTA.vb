@@ -610,7 +610,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
         Catch ex As Exception
             ' Returns only the exception text. Any messages gathered before the exception are not
             ' included.
-            str_mensaje = ex.Message.ToString
+            str_mensaje = ex.Message
             Return str_mensaje
         End Try
     End Function
@@ -903,7 +903,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
             ' the result of the insert.
             Return str_mensaje
         Catch ex As Exception
-            str_mensaje = ex.Message.ToString
+            str_mensaje = ex.Message
             Return str_mensaje
         End Try
     End Function
@@ -1226,7 +1226,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
             ' DataSet.
             Return str_mensaje
         Catch ex As Exception
-            str_mensaje = ex.Message.ToString
+            str_mensaje = ex.Message
             Return str_mensaje
         End Try
     End Function
@@ -1312,7 +1312,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
             ' An empty string lets the status change run.
             Return str_mensaje
         Catch ex As Exception
-            str_mensaje = ex.Message.ToString
+            str_mensaje = ex.Message
             Return str_mensaje
         End Try
     End Function

@@ -238,7 +238,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             Return str_Fila
 
         Catch ex As Exception
-            str_Fila = ex.Message.ToString
+            str_Fila = ex.Message
             Return str_Fila
         End Try
     End Function
@@ -535,7 +535,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             Return str_Fila
 
         Catch ex As Exception
-            str_Fila = ex.Message.ToString
+            str_Fila = ex.Message
             Return str_Fila
         End Try
 
@@ -704,7 +704,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
             Return str_Fila
 
         Catch ex As Exception
-            str_Fila = ex.Message.ToString
+            str_Fila = ex.Message
             Return str_Fila
         End Try
 
@@ -812,7 +812,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
 
         Catch ex As Exception
             ' Any exception returns only its message, which still stops the status update.
-            str_Fila = ex.Message.ToString
+            str_Fila = ex.Message
             Return str_Fila
         End Try
 

@@ -264,7 +264,7 @@ Public Class C_TBL_Fechas_Programar
             ' for example .Length or .IndexOf on a Nothing argument, which passes the "T"
             ' comparison as if it were "". The result is still non-empty, so the caller treats it
             ' as a failed validation.
-            vl_Mensaje_Validacion = ex.Message.ToString()
+            vl_Mensaje_Validacion = ex.Message
             Return vl_Mensaje_Validacion
         End Try
     End Function
@@ -319,7 +319,7 @@ Public Class C_TBL_Fechas_Programar
             End If
             Return vl_Mensaje_Validacion
         Catch ex As Exception
-            vl_Mensaje_Validacion = ex.Message.ToString()
+            vl_Mensaje_Validacion = ex.Message
             Return vl_Mensaje_Validacion
         End Try
     End Function
@@ -409,7 +409,7 @@ Public Class C_TBL_Fechas_Programar
             End If
             Return vl_Mensaje_Validacion
         Catch ex As Exception
-            vl_Mensaje_Validacion = ex.Message.ToString()
+            vl_Mensaje_Validacion = ex.Message
             Return vl_Mensaje_Validacion
         End Try
     End Function
@@ -491,7 +491,7 @@ Public Class C_TBL_Fechas_Programar
             End If
             Return vl_Mensaje_Validacion
         Catch ex As Exception
-            vl_Mensaje_Validacion = ex.Message.ToString()
+            vl_Mensaje_Validacion = ex.Message
             Return vl_Mensaje_Validacion
         End Try
     End Function

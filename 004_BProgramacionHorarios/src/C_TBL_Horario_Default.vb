@@ -214,7 +214,7 @@ Public Class C_TBL_Horario_Default
 
             Return str_Mensaje
         Catch ex As Exception
-            str_Mensaje = ex.Message.ToString
+            str_Mensaje = ex.Message
             Return str_Mensaje
         End Try
     End Function
@@ -273,7 +273,7 @@ Public Class C_TBL_Horario_Default
 
             Return str_Mensaje
         Catch ex As Exception
-            str_Mensaje = ex.Message.ToString
+            str_Mensaje = ex.Message
             Return str_Mensaje
         End Try
     End Function
@@ -370,7 +370,7 @@ Public Class C_TBL_Horario_Default
 
             Return str_Mensaje
         Catch ex As Exception
-            str_Mensaje = ex.Message.ToString
+            str_Mensaje = ex.Message
             Return str_Mensaje
         End Try
     End Function
@@ -443,7 +443,7 @@ Public Class C_TBL_Horario_Default
 
             Return str_Mensaje
         Catch ex As Exception
-            str_Mensaje = ex.Message.ToString
+            str_Mensaje = ex.Message
             Return str_Mensaje
         End Try
     End Function

@@ -387,7 +387,7 @@ Public Class C_TBL_Horario_Programar
             End If
             Return sMensaje
         Catch ex As Exception
-            sMensaje = ex.Message.ToString
+            sMensaje = ex.Message
             Return sMensaje
         End Try
     End Function
@@ -481,7 +481,7 @@ Public Class C_TBL_Horario_Programar
             End If
             Return sMensaje
         Catch ex As Exception
-            sMensaje = ex.Message.ToString
+            sMensaje = ex.Message
             Return sMensaje
         End Try
     End Function
@@ -604,7 +604,7 @@ Public Class C_TBL_Horario_Programar
             End If
             Return sMensaje
         Catch ex As Exception
-            sMensaje = ex.Message.ToString
+            sMensaje = ex.Message
             Return sMensaje
         End Try
     End Function
@@ -686,7 +686,7 @@ Public Class C_TBL_Horario_Programar
             End If
             Return sMensaje
         Catch ex As Exception
-            sMensaje = ex.Message.ToString
+            sMensaje = ex.Message
             Return sMensaje
         End Try
     End Function

@@ -446,7 +446,7 @@ Public Class C_CodigoImagenes
             ' If an argument is Nothing, a later member call such as IndexOf or Length throws. The
             ' exception text then replaces any messages gathered so far. The text is non-empty, so
             ' the caller still refuses the call.
-            str_sal_Validacion_Get_TBL_CABECERO_HOME = ex.Message.ToString
+            str_sal_Validacion_Get_TBL_CABECERO_HOME = ex.Message
             Return str_sal_Validacion_Get_TBL_CABECERO_HOME
 
         End Try
@@ -530,7 +530,7 @@ Public Class C_CodigoImagenes
             Return str_sal_Validacion_Insert_TBL_CABECERO_HOME
 
         Catch ex As Exception
-            str_sal_Validacion_Insert_TBL_CABECERO_HOME = ex.Message.ToString
+            str_sal_Validacion_Insert_TBL_CABECERO_HOME = ex.Message
             Return str_sal_Validacion_Insert_TBL_CABECERO_HOME
         End Try
 
@@ -637,7 +637,7 @@ Public Class C_CodigoImagenes
             Return str_sal_Validacion_Update_sq_tblCabeceroHome
 
         Catch ex As Exception
-            str_sal_Validacion_Update_sq_tblCabeceroHome = ex.Message.ToString
+            str_sal_Validacion_Update_sq_tblCabeceroHome = ex.Message
             Return str_sal_Validacion_Update_sq_tblCabeceroHome
         End Try
 
@@ -724,7 +724,7 @@ Public Class C_CodigoImagenes
             Return str_sal_Validacion_Update_sq_tblCabeceroHome
 
         Catch ex As Exception
-            str_sal_Validacion_Update_sq_tblCabeceroHome = ex.Message.ToString
+            str_sal_Validacion_Update_sq_tblCabeceroHome = ex.Message
             Return str_sal_Validacion_Update_sq_tblCabeceroHome
         End Try
 

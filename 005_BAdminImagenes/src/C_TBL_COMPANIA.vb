@@ -218,7 +218,7 @@ Public Class C_TBL_COMPANIA
             str_Resultado = str_Error
             Return str_Resultado
         Catch ex As Exception
-            str_Error = ex.Message.ToString
+            str_Error = ex.Message
             str_Resultado = str_Error
             Return str_Resultado
         End Try
@@ -279,7 +279,7 @@ Public Class C_TBL_COMPANIA
             str_Resultado = str_Error
             Return str_Resultado
         Catch ex As Exception
-            str_Error = ex.Message.ToString
+            str_Error = ex.Message
             str_Resultado = str_Error
             Return str_Resultado
         End Try
@@ -364,7 +364,7 @@ Public Class C_TBL_COMPANIA
             str_Resultado = str_Error
             Return str_Resultado
         Catch ex As Exception
-            str_Error = ex.Message.ToString
+            str_Error = ex.Message
             str_Resultado = str_Error
             Return str_Resultado
         End Try
@@ -452,7 +452,7 @@ Public Class C_TBL_COMPANIA
             str_Resultado = str_Error
             Return str_Resultado
         Catch ex As Exception
-            str_Error = ex.Message.ToString
+            str_Error = ex.Message
             str_Resultado = str_Error
             Return str_Resultado
         End Try

@@ -347,7 +347,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             Return str_result
 
         Catch Exc As Exception
-            str_result = Exc.Message.ToString
+            str_result = Exc.Message
             Return str_result
         End Try
 
@@ -451,7 +451,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             Return str_result
 
         Catch Exc As Exception
-            str_result = Exc.Message.ToString
+            str_result = Exc.Message
             Return str_result
         End Try
 
@@ -591,7 +591,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             Return str_result
 
         Catch Exc As Exception
-            str_result = Exc.Message.ToString
+            str_result = Exc.Message
             Return str_result
         End Try
 
@@ -695,7 +695,7 @@ Public Class C_TBL_COMPANIA_USUARIO
             Return str_result
 
         Catch Exc As Exception
-            str_result = Exc.Message.ToString
+            str_result = Exc.Message
             Return str_result
         End Try
 

@@ -317,7 +317,7 @@ Public Class C_TBL_DETALLE_HOME
 
             Return str_mensaje
         Catch ex As Exception
-            str_mensaje = ex.Message.ToString
+            str_mensaje = ex.Message
             Return str_mensaje
         End Try
     End Function
@@ -401,7 +401,7 @@ Public Class C_TBL_DETALLE_HOME
 
             Return str_mensaje
         Catch ex As Exception
-            str_mensaje = ex.Message.ToString
+            str_mensaje = ex.Message
             Return str_mensaje
         End Try
     End Function
@@ -516,7 +516,7 @@ Public Class C_TBL_DETALLE_HOME
 
             Return str_mensaje
         Catch ex As Exception
-            str_mensaje = ex.Message.ToString
+            str_mensaje = ex.Message
             Return str_mensaje
         End Try
     End Function
@@ -604,7 +604,7 @@ Public Class C_TBL_DETALLE_HOME
 
             Return str_mensaje
         Catch ex As Exception
-            str_mensaje = ex.Message.ToString
+            str_mensaje = ex.Message
             Return str_mensaje
         End Try
     End Function

@@ -409,7 +409,7 @@ Public Class C_TBL_IMAGES_HOME
             Validar_Datos_Get_TBL_IMAGES_HOME = str_validacion
 
         Catch ex As System.Exception
-            str_validacion = ex.Message.ToString
+            str_validacion = ex.Message
             Validar_Datos_Get_TBL_IMAGES_HOME = str_validacion
         End Try
 
@@ -573,7 +573,7 @@ Public Class C_TBL_IMAGES_HOME
             Validar_Datos_Insert_TBL_IMAGES_HOME = str_validacion
 
         Catch ex As System.Exception
-            str_validacion = ex.Message.ToString
+            str_validacion = ex.Message
             Validar_Datos_Insert_TBL_IMAGES_HOME = str_validacion
         End Try
 
@@ -784,7 +784,7 @@ Public Class C_TBL_IMAGES_HOME
             Validar_Datos_Update_TBL_IMAGES_HOME = str_validacion
 
         Catch ex As System.Exception
-            str_validacion = ex.Message.ToString
+            str_validacion = ex.Message
             Validar_Datos_Update_TBL_IMAGES_HOME = str_validacion
         End Try
 
@@ -913,7 +913,7 @@ Public Class C_TBL_IMAGES_HOME
             Validar_Datos_Update_Sts_TBL_IMAGES_HOME = str_validacion
 
         Catch ex As System.Exception
-            str_validacion = ex.Message.ToString
+            str_validacion = ex.Message
             Validar_Datos_Update_Sts_TBL_IMAGES_HOME = str_validacion
         End Try
 
@@ -1082,7 +1082,7 @@ Public Class C_TBL_IMAGES_HOME
             Validar_Datos_Update_TBL_IMAGES_HOME_Campos = str_validacion
 
         Catch ex As System.Exception
-            str_validacion = ex.Message.ToString
+            str_validacion = ex.Message
             Validar_Datos_Update_TBL_IMAGES_HOME_Campos = str_validacion
         End Try
 

@@ -306,7 +306,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
             Return str_cadValida
 
         Catch ex As Exception
-            str_cadValida = ex.Message.ToString
+            str_cadValida = ex.Message
             Return str_cadValida
         End Try
     End Function
@@ -472,7 +472,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
             Return str_cadValida
 
         Catch ex As Exception
-            str_cadValida = ex.Message.ToString
+            str_cadValida = ex.Message
             Return str_cadValida
         End Try
     End Function
@@ -670,7 +670,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
             Return str_cadValida
 
         Catch ex As Exception
-            str_cadValida = ex.Message.ToString
+            str_cadValida = ex.Message
             Return str_cadValida
         End Try
     End Function
@@ -758,7 +758,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
             Return str_cadValida
 
         Catch ex As Exception
-            str_cadValida = ex.Message.ToString
+            str_cadValida = ex.Message
             Return str_cadValida
         End Try
     End Function
@@ -849,7 +849,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
             Return str_cadValida
 
         Catch ex As Exception
-            str_cadValida = ex.Message.ToString
+            str_cadValida = ex.Message
             Return str_cadValida
         End Try
     End Function
