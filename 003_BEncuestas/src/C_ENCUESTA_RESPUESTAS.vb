@@ -139,7 +139,6 @@ Public Class C_ENCUESTA_RESPUESTAS
 
     Public Function F_SET_INSERT_TBL_ENCUESTA_RESPUESTAS(pID_ENCUESTA As String, pTER_CODIGO_PROMOCION As String, pTER_CODIGO_PROMOCION_DESC As String, pTER_NUMERO_RESERVACION As String, pTER_CORREO_CLIENTE As String, pTER_NOMBRE As String, pTER_FECHA_RESERVACION As String, pTER_FECHA_LANZAMIENTO As String, pTER_FECHA_ENCUESTA As String, pTER_FECHA_INICIAL_PROMO As String, pTER_FECHA_FINAL_PROMO As String, pTER_USUARIOREGISTRO As String, str_NombreDataBase As String) As String
         Dim Ds As New DataSet
-        Dim str_cadena_sql As String
         Dim str_mensaje As String
         Dim MCC_Conexiones As New MyClsConnection10.C_Conexiones()
         Dim str_coneccion_sql As String
@@ -251,8 +250,7 @@ Public Class C_ENCUESTA_RESPUESTAS
                 ' Output parameter values are filled in once ExecuteNonQuery completes, and
                 ' closing the connection does not clear them, so reading here after Close still
                 ' sees the new id.
-                str_cadena_sql = Convert.ToString(CM_Comando.Parameters("@POU_ID_ENCUESTA_RESPUESTAS").Value)
-                Return str_cadena_sql
+                Return Convert.ToString(CM_Comando.Parameters("@POU_ID_ENCUESTA_RESPUESTAS").Value)
 
             Catch ex As Exception
                 ' The exception text goes into the shared field and is also the return value. The

@@ -75,7 +75,6 @@ Public Class C_TBL_ENCUESTA_FOLIOS
         Dim cmd As New SqlClient.SqlCommand
         Dim prm1 As New SqlClient.SqlParameter
 
-        Dim Result_ID As String
 
 
         str_ValidacionDatos = Validar_Datos_Insert_TBL_ENCUESTA_FOLIOS(pTEF_FOLIO,
@@ -122,9 +121,8 @@ Public Class C_TBL_ENCUESTA_FOLIOS
                 cmd.ExecuteNonQuery()
                 cnx.Close()
                 '
-                Result_ID = Convert.ToString(cmd.Parameters("@POU_ID_ENCUESTA_FOLIOS").Value)
+                Return Convert.ToString(cmd.Parameters("@POU_ID_ENCUESTA_FOLIOS").Value)
                 '
-                Return Result_ID
             Catch ex As Exception
                 str_mensaje = ex.Message
                 ' The exception text is returned in the place of an id, so a failed insert yields

@@ -80,7 +80,6 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
     Public Function F_SET_INSERT_TBL_ENCUESTA_PREGUNTA(pID_ENCUESTA As String, pTRP_COL As String, pTRP_OFFSET As String, pTRP_NUMERO_PREGUNTA As String, pTRP_POSICION As String, pTRP_TITULO_PREGUNTA As String, pTRP_CAJA_TEXTO As String, pTRP_CAJA_TIPO_DATO As String, pTRP_NIVEL_SATISFACION As String, pTRP_LISTADO_OPCIONES As String, pTRP_ORIGEN As String, pTRP_USUARIOREGISTRO As String, str_NombreDataBase As String) As String
         Dim ds_SalidaADO_NET As New DataSet
         Dim str_ValidacionEntradas As String
-        Dim str_salida As String
         Dim clsCONSQL As New MyClsConnection10.C_Conexiones
         Dim str_ConexionSQL As String
         Dim cn_Conect As New SqlConnection
@@ -195,8 +194,7 @@ Public Class C_TBL_ENCUESTA_PREGUNTA
                 ' Convert.ToString turns a DBNull output into an empty string. If the procedure
                 ' leaves the output unset, the method returns "" with no message. Example: an
                 ' output of 57 returns "57".
-                str_salida = Convert.ToString(cmd_Comando.Parameters("@POU_ID_ENCUESTA_PREGUNTAS").Value)
-                Return str_salida
+                Return Convert.ToString(cmd_Comando.Parameters("@POU_ID_ENCUESTA_PREGUNTAS").Value)
             Catch ex As Exception
                 str_mensaje = ex.Message
                 ' The exception text takes the place of the number. It is not numeric, which is

@@ -23,7 +23,6 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                                           str_NombreDataBase As String) As String
         Dim ds_Resultado As New DataSet
         Dim str_resultadoExec As String
-        Dim str_TERD_ID_ENCUESTA_RESPUESTAS_DET As String
         Dim MCC_Conexiones As New MyClsConnection10.C_Conexiones
 
         Dim str_ConexionSQL As String
@@ -84,8 +83,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                 conexionSQL.Close()
 
                 'toma los parametros de salida
-                str_TERD_ID_ENCUESTA_RESPUESTAS_DET = Convert.ToString(comandoSQL.Parameters("@POU_ID_ENCUESTA_RESPUESTAS_DET").Value)
-                Return str_TERD_ID_ENCUESTA_RESPUESTAS_DET
+                Return Convert.ToString(comandoSQL.Parameters("@POU_ID_ENCUESTA_RESPUESTAS_DET").Value)
 
             Catch ex As Exception
                 ' Only the message text is kept; the exception type and stack are dropped.

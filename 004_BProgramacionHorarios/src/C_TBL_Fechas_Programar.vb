@@ -47,7 +47,6 @@ Public Class C_TBL_Fechas_Programar
         Dim Validar_Datos As String
 
         Dim v_Cadena As String
-        Dim v_Valor As String
 
         Dim vl_conn As New SqlClient.SqlConnection
         Dim vl_comm As New SqlClient.SqlCommand
@@ -93,8 +92,7 @@ Public Class C_TBL_Fechas_Programar
                 ' Output parameter values are filled in once ExecuteNonQuery returns, so reading
                 ' the value after Close works. If the procedure leaves the id unset, the DBNull
                 ' value converts to "".
-                v_Valor = Convert.ToString(vl_comm.Parameters("@POU_Idx_Fechas_Programar").Value)
-                Return v_Valor
+                Return Convert.ToString(vl_comm.Parameters("@POU_Idx_Fechas_Programar").Value)
 
             Catch ex As Exception
                 ' On failure the exception text is returned in place of an id.

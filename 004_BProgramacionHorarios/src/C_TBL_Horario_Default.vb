@@ -28,7 +28,6 @@ Public Class C_TBL_Horario_Default
     Public Function F_SET_INSERT_TBL_Horario_Default(pHD_Dias As String, pHD_HorarioInicio As String, pHD_HorarioFin As String, pHD_Usuario As String) As String
         Dim _dtsResult As New DataSet
         Dim str_Validacion As String = Validar_Datos_Insert_TBL_Horario_Default(pHD_Dias, pHD_HorarioInicio, pHD_HorarioFin, pHD_Usuario)
-        Dim str_Insert As String
         Dim str_Conexion As String
         Dim sqlConexion As New SqlConnection
         Dim sqlComando As New SqlCommand
@@ -66,12 +65,7 @@ Public Class C_TBL_Horario_Default
                 sqlComando.ExecuteNonQuery()
                 sqlConexion.Close()
                 '>-----------
-                Dim str_dato0 As String
-                str_dato0 = Convert.ToString(sqlComando.Parameters("@POU_Idx_Horario_Default").Value)
-                '>-----------
-                str_Insert = str_dato0
-                '>-----------
-                Return str_Insert
+                Return Convert.ToString(sqlComando.Parameters("@POU_Idx_Horario_Default").Value)
                 '>-----------
             Catch ex As Exception
                 str_mensaje = ex.Message

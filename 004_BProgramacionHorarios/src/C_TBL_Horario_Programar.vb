@@ -136,8 +136,6 @@ Public Class C_TBL_Horario_Programar
         '******************************************************************
         Dim oDataSet As New Data.DataSet
         Dim sMensaje As String
-        Dim sPOU_Idx_Horario_Programar As String
-        Dim sResultado As String
         'Defino los objetos necesarios para ejecutar el procedimiento almacenado
         Dim oConexion As New SqlConnection
         Dim oComando As New SqlCommand
@@ -186,19 +184,15 @@ Public Class C_TBL_Horario_Programar
                 ' Convert.ToString turns a DBNull output into an empty string. A procedure that
                 ' does not set the output therefore yields an empty result rather than an
                 ' exception.
-                sPOU_Idx_Horario_Programar = Convert.ToString(oComando.Parameters("@POU_Idx_Horario_Programar").Value)
-                sResultado = sPOU_Idx_Horario_Programar
-                Return sResultado
+                Return Convert.ToString(oComando.Parameters("@POU_Idx_Horario_Programar").Value)
             Catch ex As Exception
                 str_mensaje = ex.Message
-                sResultado = str_mensaje
-                Return sResultado
+                Return str_mensaje
             Finally
                 oConexion.Close()
             End Try
         Else
-            sResultado = sMensaje
-            Return sResultado
+            Return sMensaje
         End If
     End Function
 #End Region

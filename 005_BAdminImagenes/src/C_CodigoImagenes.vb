@@ -188,7 +188,7 @@ Public Class C_CodigoImagenes
         ' Returns the new header ID as text. When validation fails or an exception is raised, it
         ' returns that message text instead.
         Dim myDsObjetoX As New Data.DataSet
-        Dim Msj, Salida, str_Valor_Retorno As String
+        Dim Msj, Salida As String
         Dim MyConection As New SqlClient.SqlConnection
         Dim MyCommand As New SqlClient.SqlCommand
         Dim MyParameter As New SqlClient.SqlParameter
@@ -237,8 +237,7 @@ Public Class C_CodigoImagenes
 
                 ' Convert.ToString turns a DBNull output into an empty string, so an insert that
                 ' set no ID returns "".
-                str_Valor_Retorno = Convert.ToString(MyCommand.Parameters("@POU_Id_CabeceroHome").Value)
-                Return str_Valor_Retorno
+                Return Convert.ToString(MyCommand.Parameters("@POU_Id_CabeceroHome").Value)
 
             Catch ex As Exception
                 str_mensaje = ex.Message

@@ -39,7 +39,6 @@ Public Class C_TBL_COMPANIA
         Dim dts_Error As New DataSet
 
         Dim str_cnx As String
-        Dim str_Resultado As String
 
         Dim Cnx As New SqlConnection
         Dim Cmd As New SqlCommand
@@ -71,9 +70,8 @@ Public Class C_TBL_COMPANIA
                 Cmd.ExecuteNonQuery()
                 Cnx.Close()
 
-                str_Resultado = Convert.ToString(Cmd.Parameters("@POU_Id_Compania").Value)
+                Return Convert.ToString(Cmd.Parameters("@POU_Id_Compania").Value)
 
-                Return str_Resultado
 
             Catch ex As Exception
                 str_mensaje = ex.Message

@@ -50,7 +50,6 @@ Public Class C_TBL_COMPANIA_USUARIO
 
         Dim ds_Datos As New DataSet
         Dim str_resultado As String
-        Dim str_resultadop As String
         Dim str_conString As String
 
         Dim sql_Conect As New SqlConnection
@@ -121,11 +120,7 @@ Public Class C_TBL_COMPANIA_USUARIO
                 sql_Conect.Close()
 
                 'Se comprueba si los parametros de salida se cargaron con un valor
-                str_resultadop = ""
-                str_resultadop = Convert.ToString(sql_Comand.Parameters("@POU_Id_Compania_Usuario").Value)
-
-
-                Return str_resultadop
+                Return Convert.ToString(sql_Comand.Parameters("@POU_Id_Compania_Usuario").Value)
 
             Catch Exc As Exception
                 str_mensaje = Exc.Message

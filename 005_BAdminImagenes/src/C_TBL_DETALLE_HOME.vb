@@ -65,7 +65,6 @@ Public Class C_TBL_DETALLE_HOME
 
         Dim DS_Resultado As New Data.DataSet
         Dim str_Validacion As String
-        Dim str_intIDNumero As String
 
 
         Dim COLConexion As New SqlConnection
@@ -116,8 +115,7 @@ Public Class C_TBL_DETALLE_HOME
 
                 ' Output parameter values stay on the command after the connection closes, so
                 ' reading the value here still works.
-                str_intIDNumero = Convert.ToString(comand.Parameters("@POU_Id_DetalleHome").Value)
-                Return str_intIDNumero
+                Return Convert.ToString(comand.Parameters("@POU_Id_DetalleHome").Value)
 
             Catch ex As Exception
                 str_mensaje = ex.Message

@@ -51,7 +51,6 @@ Public Class C_TBL_IMAGES_HOME
 
         Dim DS_Datos As DataSet = New DataSet
         Dim str_validacion As String
-        Dim str_Result As String
         Dim str_ConnString As String
         Dim SQLInsertP As SqlConnection = New SqlConnection()
         Dim SQLInsertCMD As SqlCommand = New SqlCommand()
@@ -112,9 +111,7 @@ Public Class C_TBL_IMAGES_HOME
                 ' Close Connection To Database
                 SQLInsertP.Close()
 
-                str_Result = Convert.ToString(SQLInsertCMD.Parameters("@POU_ID_IMAGE_HOME").Value)
-
-                F_SET_INSERT_TBL_IMAGES_HOME_COMPANIA = str_Result
+                F_SET_INSERT_TBL_IMAGES_HOME_COMPANIA = Convert.ToString(SQLInsertCMD.Parameters("@POU_ID_IMAGE_HOME").Value)
 
             Catch ex As Exception
                 str_mensaje = ex.Message()

@@ -27,7 +27,7 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
     Public Function F_SET_INSERT_TBL_PROMOCIONES_DEL_MES_SITIOS(ByVal pID_DETALLEHOME As String, ByVal pID_COMPANIA As String, ByVal pP_NOMBRE_IMG As String, ByVal pP_NOMBRE_IMG_CONT As String, ByVal pP_TOOLTIP As String, ByVal pP_POSICION As String, ByVal pUSUREG As String, ByVal str_NombreDataBase As String) As String
         Dim ds_Datos As New DataSet
         Dim str_resultado As String = Validar_Datos_Insert_TBL_PROMOCIONES_DEL_MES_SITIOS(pID_DETALLEHOME, pID_COMPANIA, pP_NOMBRE_IMG, pP_NOMBRE_IMG_CONT, pP_TOOLTIP, pP_POSICION, pUSUREG)
-        Dim str_cadConexion, str_valorRetorno As String
+        Dim str_cadConexion As String
         Dim oCon As New SqlConnection
         Dim oCmd As New SqlCommand
         Dim oPar As New SqlParameter
@@ -51,9 +51,8 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 oCon.Open()
                 oCmd.ExecuteNonQuery()
                 oCon.Close()
-                str_valorRetorno = System.Convert.ToString(oCmd.Parameters("@POU_ID_PROMOCION").Value)
+                Return System.Convert.ToString(oCmd.Parameters("@POU_ID_PROMOCION").Value)
 
-                Return str_valorRetorno
 
             Catch ex As Exception
                 str_mensaje = ex.Message

@@ -17,7 +17,6 @@ Public Class C_TBL_FICHAHISTORICA
         Dim pasado As Integer
 
         Dim sMsg As String = ""
-        Dim result As String
         'Ejecuta el SP de insertar (devuelve clave de Ficha)
         ID_Ficha = F_SET_INSERT_TBL_FICHAHISTORICA(sUsuario, pDataBase)
 
@@ -72,8 +71,7 @@ Public Class C_TBL_FICHAHISTORICA
             End If
         End While
 
-        result = ID_Ficha
-        Return result
+        Return ID_Ficha
 
     End Function
 
@@ -221,8 +219,6 @@ Public Class C_TBL_FICHAHISTORICA
     Private Function F_SET_INSERT_TBL_FICHAHISTORICA(ByVal pUSUARIOREGISTRO As String, ByVal pDataBase As String) As String
         Dim lobjDataSet As New DataSet
         Dim lCls_StrConnString As New MyClsConnection10.C_Conexiones
-        Dim strRetorno As String
-        Dim strID_RetornoBase As String
 
         Dim lSqlC_Cnn As New SqlConnection
         Dim lSqlC_Comando As New SqlCommand
@@ -252,11 +248,7 @@ Public Class C_TBL_FICHAHISTORICA
 
                 ' An output parameter's value is filled in once ExecuteNonQuery completes, so it
                 ' can be read after the connection is closed.
-                strID_RetornoBase = Convert.ToString(lSqlC_Comando.Parameters("@POU_ID_FICHAHISTORICA").Value)
-
-                strRetorno = strID_RetornoBase
-
-                Return strRetorno
+                Return Convert.ToString(lSqlC_Comando.Parameters("@POU_ID_FICHAHISTORICA").Value)
 
             Catch e As Exception
                 str_mensaje = e.Message
