@@ -234,17 +234,17 @@ namespace CaptchaWeb
             // exact name and declared as a web resource.
             imgHelp.Attributes.Add("src", this.Page.ClientScript.GetWebResourceUrl(typeof(CaptchaWeb), "CaptchaWeb.help_173775.png"));
 
-            LinkButton lbkHelp = new LinkButton();
-            lbkHelp.ID = "LinkHelpId_";
-            lbkHelp.Text = "Help";
-            lbkHelp.Controls.Add(imgHelp);
+            LinkButton lnkHelp = new LinkButton();
+            lnkHelp.ID = "LinkHelpId_";
+            lnkHelp.Text = "Help";
+            lnkHelp.Controls.Add(imgHelp);
             // The fragment points at the div with id openModal_ that is written right after it.
-            lbkHelp.Attributes.Add("href", "#openModal_");
-            lbkHelp.Controls.Add(new LiteralControl("<div id='openModal_' class='modalDialog' style='color:black'><div><a href='#close' title='Close' class='close'>X</a>"));
-            lbkHelp.Controls.Add(new LiteralControl("<h4>Información</h4>"));
-            lbkHelp.Controls.Add(new LiteralControl("Por favor seleccione la casilla, para comprobar que no es un robot."));
-            lbkHelp.Controls.Add(new LiteralControl("</div>"));
-            lbkHelp.Controls.Add(new LiteralControl("</div>"));
+            lnkHelp.Attributes.Add("href", "#openModal_");
+            lnkHelp.Controls.Add(new LiteralControl("<div id='openModal_' class='modalDialog' style='color:black'><div><a href='#close' title='Close' class='close'>X</a>"));
+            lnkHelp.Controls.Add(new LiteralControl("<h4>Información</h4>"));
+            lnkHelp.Controls.Add(new LiteralControl("Por favor seleccione la casilla, para comprobar que no es un robot."));
+            lnkHelp.Controls.Add(new LiteralControl("</div>"));
+            lnkHelp.Controls.Add(new LiteralControl("</div>"));
 
             #region "ASIGNACION DE CONTROLES AL OBJETO"
 
@@ -259,7 +259,7 @@ namespace CaptchaWeb
             PnlNoSoyRobot.Controls.Add(new LiteralControl("&nbsp;&nbsp;"));
             PnlNoSoyRobot.Controls.Add(btnEnviar);
             PnlNoSoyRobot.Controls.Add(new LiteralControl("&nbsp;&nbsp;"));
-            PnlNoSoyRobot.Controls.Add(lbkHelp);
+            PnlNoSoyRobot.Controls.Add(lnkHelp);
             PnlNoSoyRobot.Controls.Add(new LiteralControl("</td></tr>"));
             PnlNoSoyRobot.Controls.Add(new LiteralControl("</table>"));
             #endregion
@@ -304,16 +304,16 @@ namespace CaptchaWeb
             // in full.
             txtCaptcha.MaxLength = 10;
 
-            Image imgRftresh = new Image();
-            imgRftresh.Attributes.Add("src", this.Page.ClientScript.GetWebResourceUrl(typeof(CaptchaWeb), "CaptchaWeb.06_1720769.png"));
-            imgRftresh.Width = 35;
-            imgRftresh.Attributes.Add("alt", "refresh");
+            Image imgRefresh = new Image();
+            imgRefresh.Attributes.Add("src", this.Page.ClientScript.GetWebResourceUrl(typeof(CaptchaWeb), "CaptchaWeb.06_1720769.png"));
+            imgRefresh.Width = 35;
+            imgRefresh.Attributes.Add("alt", "refresh");
 
             Refresh = new LinkButton();
             Refresh.ID = "RefreshId";
             Refresh.Attributes.Add("style", "font-size:12px");
             Refresh.CssClass = "RefreshCss";
-            Refresh.Controls.Add(imgRftresh);
+            Refresh.Controls.Add(imgRefresh);
             Refresh.Click += Refresh_Click;
 
             Image imgHelp = new Image();
@@ -323,11 +323,11 @@ namespace CaptchaWeb
             imgHelp.Width = 32;
             imgHelp.Attributes.Add("src", this.Page.ClientScript.GetWebResourceUrl(typeof(CaptchaWeb), "CaptchaWeb.help_173775.png"));
 
-            LinkButton lbkHelp = new LinkButton();
-            lbkHelp.ID = "LinkHelpId";
-            lbkHelp.Text = "Help";
-            lbkHelp.Controls.Add(imgHelp);
-            lbkHelp.Attributes.Add("href", "#openModal");
+            LinkButton lnkHelp = new LinkButton();
+            lnkHelp.ID = "LinkHelpId";
+            lnkHelp.Text = "Help";
+            lnkHelp.Controls.Add(imgHelp);
+            lnkHelp.Attributes.Add("href", "#openModal");
 
             ValidarCaptcha = new LinkButton();
             ValidarCaptcha.ID = "ValidarCaptchaId";
@@ -363,7 +363,7 @@ namespace CaptchaWeb
             pnpCapcha.Controls.Add(new LiteralControl("<div>"));
             pnpCapcha.Controls.Add(Refresh);
             pnpCapcha.Controls.Add(new LiteralControl("&nbsp;"));
-            pnpCapcha.Controls.Add(lbkHelp);
+            pnpCapcha.Controls.Add(lnkHelp);
             pnpCapcha.Controls.Add(new LiteralControl("<div id='openModal' class='modalDialog' style='color:black'><div><a href='#close' title='Close' class='close'>X</a>"));
             pnpCapcha.Controls.Add(new LiteralControl("<h4>Información</h4>"));
             pnpCapcha.Controls.Add(new LiteralControl("Por favor ingrese el texto de la imagen, para comprobar que no es un robot"));
@@ -396,7 +396,7 @@ namespace CaptchaWeb
             SetCaptcha();
         }
 
-        /*"NoSoyRobot", aca decimos que cuando se de click en el boton "Enviar" se validara que el campo esta tilde given a seleccionado (true). Si no se selecciona nos mostrara el Lable (lblMsjNosoyRobot) con el texto => "Por favor seleccione la casilla, para comprobar que no es un robot." mencionado anteriormente en esta area.
+        /*"NoSoyRobot", aca decimos que cuando se de click en el boton "Enviar" se validara que el campo esta tildado o seleccionado (true). Si no se selecciona nos mostrara el Lable (lblMsjNosoyRobot) con el texto => "Por favor seleccione la casilla, para comprobar que no es un robot." mencionado anteriormente en esta area.
          */
         private void BtnEnviar_Click(object sender, EventArgs e)
         {
