@@ -73,7 +73,7 @@ Public Class C_TBL_ENCUESTA_FOLIOS
 
 
         Dim cmd As New SqlClient.SqlCommand
-        Dim prm1 As New SqlClient.SqlParameter
+        Dim prm As New SqlClient.SqlParameter
 
 
 
@@ -93,29 +93,29 @@ Public Class C_TBL_ENCUESTA_FOLIOS
                 ' order.
                 cmd.CommandType = CommandType.StoredProcedure
                 '
-                prm1 = New SqlClient.SqlParameter("@PIN_TEF_FOLIO", SqlDbType.NVarChar, 100)
-                prm1.Direction = ParameterDirection.Input
+                prm = New SqlClient.SqlParameter("@PIN_TEF_FOLIO", SqlDbType.NVarChar, 100)
+                prm.Direction = ParameterDirection.Input
                 ' Parameter sizes are 100, while the validator limits the folio to 20, the e-mail
                 ' to 60 and the user to 30 characters. The validator is therefore what bounds
                 ' these lengths.
-                prm1.Value = pTEF_FOLIO
-                cmd.Parameters.Add(prm1)
+                prm.Value = pTEF_FOLIO
+                cmd.Parameters.Add(prm)
                 '
-                prm1 = New SqlClient.SqlParameter("@PIN_TEF_EMAIL", SqlDbType.NVarChar, 100)
-                prm1.Direction = ParameterDirection.Input
-                prm1.Value = pTEF_EMAIL
-                cmd.Parameters.Add(prm1)
+                prm = New SqlClient.SqlParameter("@PIN_TEF_EMAIL", SqlDbType.NVarChar, 100)
+                prm.Direction = ParameterDirection.Input
+                prm.Value = pTEF_EMAIL
+                cmd.Parameters.Add(prm)
                 '
-                prm1 = New SqlClient.SqlParameter("@PIN_TEF_USUARIOREGISTRO", SqlDbType.NVarChar, 100)
-                prm1.Direction = ParameterDirection.Input
-                prm1.Value = pTEF_USUARIOREGISTRO
-                cmd.Parameters.Add(prm1)
+                prm = New SqlClient.SqlParameter("@PIN_TEF_USUARIOREGISTRO", SqlDbType.NVarChar, 100)
+                prm.Direction = ParameterDirection.Input
+                prm.Value = pTEF_USUARIOREGISTRO
+                cmd.Parameters.Add(prm)
                 '
-                prm1 = New SqlClient.SqlParameter("@POU_ID_ENCUESTA_FOLIOS", SqlDbType.Decimal, 100)
+                prm = New SqlClient.SqlParameter("@POU_ID_ENCUESTA_FOLIOS", SqlDbType.Decimal, 100)
                 ' Output only: no value is set before execution, and the procedure supplies the
                 ' new id.
-                prm1.Direction = ParameterDirection.Output
-                cmd.Parameters.Add(prm1)
+                prm.Direction = ParameterDirection.Output
+                cmd.Parameters.Add(prm)
                 '
                 cnx.Open()
                 cmd.ExecuteNonQuery()

@@ -111,7 +111,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                                           pTERD_USUARIOREGISTRO As String) As String
         ' Messages accumulate instead of stopping at the first failure, so one field can add
         ' several. For example, "" adds both the blank message and the non-numeric message.
-        Dim str_Fila As String = ""
+        Dim str_Validacion As String = ""
 
         Try
 
@@ -120,20 +120,20 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                 ' Only "" and a single space count as blank here. Two spaces fall through to the
                 ' numeric check instead.
                 If pID_ENCUESTA_RESPUESTAS = "" Or pID_ENCUESTA_RESPUESTAS = " " Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
                 If Not IsNumeric(pID_ENCUESTA_RESPUESTAS) Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, solo se aceptan valores númericos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, solo se aceptan valores númericos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
                 ' The comparison is on the text, so only the exact string "0" matches.
                 If pID_ENCUESTA_RESPUESTAS = "0" Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, no acepta valor CERO (0). <br>"
                 End If
             End If
 
@@ -141,45 +141,45 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                 ' Val reads the leading number, so "-5" passes IsNumeric but is reported here as
                 ' negative.
                 If Val(pID_ENCUESTA_RESPUESTAS) < 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores negativos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores negativos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
                 ' Flags any dot, for example "12.5" or ".5".
                 If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) >= 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores decimales. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
 
             'Validar ID_ENCUESTA_PREGUNTAS
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If pID_ENCUESTA_PREGUNTAS = "" Or pID_ENCUESTA_PREGUNTAS = " " Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If Not IsNumeric(pID_ENCUESTA_PREGUNTAS) Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, solo se aceptan valores númericos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, solo se aceptan valores númericos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If pID_ENCUESTA_PREGUNTAS = "0" Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If Val(pID_ENCUESTA_PREGUNTAS) < 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores negativos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores negativos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) >= 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores decimales. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
 
@@ -188,27 +188,27 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                 ' On insert the answer text may be numeric. Only blank, the exact "0" and more
                 ' than 50 characters are rejected.
                 If pTERD_RESPUESTA = "" Or pTERD_RESPUESTA = " " Then
-                    str_Fila += "El campo: pTERD_RESPUESTA, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pTERD_RESPUESTA, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pTERD_RESPUESTA <> "T" Then
                 If pTERD_RESPUESTA = "0" Then
-                    str_Fila += "El campo: pTERD_RESPUESTA, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pTERD_RESPUESTA, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pTERD_RESPUESTA <> "T" Then
                 ' Allows 50 characters; a 51-character answer adds this message.
                 If pTERD_RESPUESTA.Length > 50 Then
-                    str_Fila += "El campo: pTERD_RESPUESTA, supera la longitud permitida. Longitud Permitida: 50.<br>"
+                    str_Validacion += "El campo: pTERD_RESPUESTA, supera la longitud permitida. Longitud Permitida: 50.<br>"
                 End If
             End If
 
             'validar TERD_USUARIOREGISTRO
             If pTERD_USUARIOREGISTRO <> "T" Then
                 If pTERD_USUARIOREGISTRO = "" Or pTERD_USUARIOREGISTRO = " " Then
-                    str_Fila += "El campo: pTERD_USUARIOREGISTRO, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pTERD_USUARIOREGISTRO, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
@@ -216,28 +216,28 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                 ' The user field must not be numeric, so "123" is rejected. "0" fails this check
                 ' and the next one, giving two messages.
                 If IsNumeric(pTERD_USUARIOREGISTRO) Then
-                    str_Fila += "El campo: pTERD_USUARIOREGISTRO, solo se aceptan valores texto. <br>"
+                    str_Validacion += "El campo: pTERD_USUARIOREGISTRO, solo se aceptan valores texto. <br>"
                 End If
             End If
 
             If pTERD_USUARIOREGISTRO <> "T" Then
                 If pTERD_USUARIOREGISTRO = "0" Then
-                    str_Fila += "El campo: pTERD_USUARIOREGISTRO, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pTERD_USUARIOREGISTRO, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pTERD_USUARIOREGISTRO <> "T" Then
                 ' Allows 30 characters; a 31-character user adds this message.
                 If pTERD_USUARIOREGISTRO.Length > 30 Then
-                    str_Fila += "El campo: pTERD_USUARIOREGISTRO, supera la longitud permitida. Longitud Permitida: 30.<br>"
+                    str_Validacion += "El campo: pTERD_USUARIOREGISTRO, supera la longitud permitida. Longitud Permitida: 30.<br>"
                 End If
             End If
 
-            Return str_Fila
+            Return str_Validacion
 
         Catch ex As Exception
-            str_Fila = ex.Message
-            Return str_Fila
+            str_Validacion = ex.Message
+            Return str_Validacion
         End Try
     End Function
 
@@ -376,165 +376,165 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                                              pID_ENCUESTA_PREGUNTAS As String, _
                                              pTERD_RESPUESTA As String, _
                                              pTERD_STATUS As String) As String
-        Dim str_Fila As String = ""
+        Dim str_Validacion As String = ""
 
         Try
             'Validar ID_ENCUESTA_RESPUESTAS_DET
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS_DET = "" Or pID_ENCUESTA_RESPUESTAS_DET = " " Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If Not IsNumeric(pID_ENCUESTA_RESPUESTAS_DET) Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, solo se aceptan valores númericos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, solo se aceptan valores númericos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS_DET = "0" Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If Val(pID_ENCUESTA_RESPUESTAS_DET) < 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores negativos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores negativos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS_DET.IndexOf(".", 0) >= 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores decimales. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores decimales. <br>"
                 End If
             End If
 
             'Validar ID_ENCUESTA_RESPUESTAS
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS = "" Or pID_ENCUESTA_RESPUESTAS = " " Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
                 If Not IsNumeric(pID_ENCUESTA_RESPUESTAS) Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, solo se aceptan valores númericos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, solo se aceptan valores númericos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS = "0" Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
                 If Val(pID_ENCUESTA_RESPUESTAS) < 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores negativos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores negativos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) >= 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores decimales. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
 
             'Validar ID_ENCUESTA_PREGUNTAS
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If pID_ENCUESTA_PREGUNTAS = "" Or pID_ENCUESTA_PREGUNTAS = " " Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If Not IsNumeric(pID_ENCUESTA_PREGUNTAS) Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, solo se aceptan valores númericos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, solo se aceptan valores númericos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If pID_ENCUESTA_PREGUNTAS = "0" Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If Val(pID_ENCUESTA_PREGUNTAS) < 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores negativos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores negativos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) >= 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores decimales. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
 
             'validar TERD_RESPUESTA
             If pTERD_RESPUESTA <> "T" Then
                 If pTERD_RESPUESTA = "" Or pTERD_RESPUESTA = " " Then
-                    str_Fila += "El campo: pTERD_RESPUESTA, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pTERD_RESPUESTA, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pTERD_RESPUESTA <> "T" Then
                 ' Here "0" is caught by this check and again by the next one, giving two messages.
                 If IsNumeric(pTERD_RESPUESTA) Then
-                    str_Fila += "El campo: pTERD_RESPUESTA, solo se aceptan valores texto. <br>"
+                    str_Validacion += "El campo: pTERD_RESPUESTA, solo se aceptan valores texto. <br>"
                 End If
             End If
 
             If pTERD_RESPUESTA <> "T" Then
                 If pTERD_RESPUESTA = "0" Then
-                    str_Fila += "El campo: pTERD_RESPUESTA, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pTERD_RESPUESTA, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pTERD_RESPUESTA <> "T" Then
                 ' The listing uses the same 50-character limit as insert.
                 If pTERD_RESPUESTA.Length > 50 Then
-                    str_Fila += "El campo: pTERD_RESPUESTA, supera la longitud permitida. Longitud Permitida: 50.<br>"
+                    str_Validacion += "El campo: pTERD_RESPUESTA, supera la longitud permitida. Longitud Permitida: 50.<br>"
                 End If
             End If
             'validar TERD_STATUS
             If pTERD_STATUS <> "T" Then
                 If pTERD_STATUS = "" Or pTERD_STATUS = " " Then
-                    str_Fila += "El campo: pTERD_STATUS, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pTERD_STATUS <> "T" Then
                 ' "" fails both the blank check and this one, giving two messages.
                 If Not IsNumeric(pTERD_STATUS) Then
-                    str_Fila += "El campo: pTERD_STATUS, solo se aceptan valores númericos. <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, solo se aceptan valores númericos. <br>"
                 End If
             End If
 
             If pTERD_STATUS <> "T" Then
                 If pTERD_STATUS = "0" Then
-                    str_Fila += "El campo: pTERD_STATUS, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pTERD_STATUS <> "T" Then
                 If Val(pTERD_STATUS) < 0 Then
-                    str_Fila += "El campo: pTERD_STATUS, no se aceptan valores negativos. <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, no se aceptan valores negativos. <br>"
                 End If
             End If
 
             If pTERD_STATUS <> "T" Then
                 If pTERD_STATUS.IndexOf(".", 0) >= 0 Then
-                    str_Fila += "El campo: pTERD_STATUS, no se aceptan valores decimales. <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
 
-            Return str_Fila
+            Return str_Validacion
 
         Catch ex As Exception
-            str_Fila = ex.Message
-            Return str_Fila
+            str_Validacion = ex.Message
+            Return str_Validacion
         End Try
 
     End Function
@@ -549,7 +549,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                                              pTERD_RESPUESTA As String, _
                                              pTERD_USUARIOREGISTRO As String, _
                                              pTERD_STATUS As String) As String
-        Dim str_Fila As String = ""
+        Dim str_Validacion As String = ""
 
         Try
             'Validar ID_ENCUESTA_RESPUESTAS_DET
@@ -557,106 +557,106 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                 If pID_ENCUESTA_RESPUESTAS_DET = "" Or pID_ENCUESTA_RESPUESTAS_DET = " " Then
                     ' The detail id follows the same five rules as the other ids: not blank,
                     ' numeric, not "0", not negative and no dot.
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If Not IsNumeric(pID_ENCUESTA_RESPUESTAS_DET) Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, solo se aceptan valores númericos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, solo se aceptan valores númericos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS_DET = "0" Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If Val(pID_ENCUESTA_RESPUESTAS_DET) < 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores negativos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores negativos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS_DET.IndexOf(".", 0) >= 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores decimales. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores decimales. <br>"
                 End If
             End If
 
             'Validar ID_ENCUESTA_RESPUESTAS
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS = "" Or pID_ENCUESTA_RESPUESTAS = " " Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
                 If Not IsNumeric(pID_ENCUESTA_RESPUESTAS) Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, solo se aceptan valores númericos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, solo se aceptan valores númericos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS = "0" Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
                 If Val(pID_ENCUESTA_RESPUESTAS) < 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores negativos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores negativos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS.IndexOf(".", 0) >= 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores decimales. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
 
             'Validar ID_ENCUESTA_PREGUNTAS
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If pID_ENCUESTA_PREGUNTAS = "" Or pID_ENCUESTA_PREGUNTAS = " " Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If Not IsNumeric(pID_ENCUESTA_PREGUNTAS) Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, solo se aceptan valores númericos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, solo se aceptan valores númericos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If pID_ENCUESTA_PREGUNTAS = "0" Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If Val(pID_ENCUESTA_PREGUNTAS) < 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores negativos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores negativos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_PREGUNTAS <> "T" Then
                 If pID_ENCUESTA_PREGUNTAS.IndexOf(".", 0) >= 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores decimales. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_PREGUNTAS, no se aceptan valores decimales. <br>"
                 End If
             End If
 
             'validar TERD_RESPUESTA
             If pTERD_RESPUESTA <> "T" Then
                 If pTERD_RESPUESTA = "" Or pTERD_RESPUESTA = " " Then
-                    str_Fila += "El campo: pTERD_RESPUESTA, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pTERD_RESPUESTA, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pTERD_RESPUESTA <> "T" Then
                 If pTERD_RESPUESTA = "0" Then
-                    str_Fila += "El campo: pTERD_RESPUESTA, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pTERD_RESPUESTA, no acepta valor CERO (0). <br>"
                 End If
             End If
 
@@ -664,46 +664,46 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                 ' Same 50-character limit as insert, so the two paths accept the same answer
                 ' lengths.
                 If pTERD_RESPUESTA.Length > 50 Then
-                    str_Fila += "El campo: pTERD_RESPUESTA, supera la longitud permitida. Longitud Permitida: 50.<br>"
+                    str_Validacion += "El campo: pTERD_RESPUESTA, supera la longitud permitida. Longitud Permitida: 50.<br>"
                 End If
             End If
             'validar TERD_STATUS
             If pTERD_STATUS <> "T" Then
                 ' Status rules match the listing check: a positive whole number or "T".
                 If pTERD_STATUS = "" Or pTERD_STATUS = " " Then
-                    str_Fila += "El campo: pTERD_STATUS, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pTERD_STATUS <> "T" Then
                 If Not IsNumeric(pTERD_STATUS) Then
-                    str_Fila += "El campo: pTERD_STATUS, solo se aceptan valores númericos. <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, solo se aceptan valores númericos. <br>"
                 End If
             End If
 
             If pTERD_STATUS <> "T" Then
                 If pTERD_STATUS = "0" Then
-                    str_Fila += "El campo: pTERD_STATUS, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pTERD_STATUS <> "T" Then
                 If Val(pTERD_STATUS) < 0 Then
-                    str_Fila += "El campo: pTERD_STATUS, no se aceptan valores negativos. <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, no se aceptan valores negativos. <br>"
                 End If
             End If
 
             If pTERD_STATUS <> "T" Then
                 If pTERD_STATUS.IndexOf(".", 0) >= 0 Then
-                    str_Fila += "El campo: pTERD_STATUS, no se aceptan valores decimales. <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
 
-            Return str_Fila
+            Return str_Validacion
 
         Catch ex As Exception
-            str_Fila = ex.Message
-            Return str_Fila
+            str_Validacion = ex.Message
+            Return str_Validacion
         End Try
 
     End Function
@@ -715,103 +715,103 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
     Private Function Validar_Datos_Update_Sts_TBL_ENCUESTA_RESPUESTAS_DET(pID_ENCUESTA_RESPUESTAS_DET As String, _
                                              pTERD_USUARIOREGISTRO As String, _
                                              pTERD_STATUS As String) As String
-        Dim str_Fila As String = ""
+        Dim str_Validacion As String = ""
 
         Try
             'Validar ID_ENCUESTA_RESPUESTAS_DET
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS_DET = "" Or pID_ENCUESTA_RESPUESTAS_DET = " " Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If Not IsNumeric(pID_ENCUESTA_RESPUESTAS_DET) Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, solo se aceptan valores númericos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, solo se aceptan valores númericos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS_DET = "0" Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If Val(pID_ENCUESTA_RESPUESTAS_DET) < 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores negativos. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores negativos. <br>"
                 End If
             End If
 
             If pID_ENCUESTA_RESPUESTAS_DET <> "T" Then
                 If pID_ENCUESTA_RESPUESTAS_DET.IndexOf(".", 0) >= 0 Then
-                    str_Fila += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores decimales. <br>"
+                    str_Validacion += "El campo: pID_ENCUESTA_RESPUESTAS_DET, no se aceptan valores decimales. <br>"
                 End If
             End If
 
             'validar TERD_USUARIOREGISTRO
             If pTERD_USUARIOREGISTRO <> "T" Then
                 If pTERD_USUARIOREGISTRO = "" Or pTERD_USUARIOREGISTRO = " " Then
-                    str_Fila += "El campo: pTERD_USUARIOREGISTRO, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pTERD_USUARIOREGISTRO, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pTERD_USUARIOREGISTRO <> "T" Then
                 ' Same rule as on insert: a numeric user such as "42" is rejected.
                 If IsNumeric(pTERD_USUARIOREGISTRO) Then
-                    str_Fila += "El campo: pTERD_USUARIOREGISTRO, solo se aceptan valores texto. <br>"
+                    str_Validacion += "El campo: pTERD_USUARIOREGISTRO, solo se aceptan valores texto. <br>"
                 End If
             End If
 
             If pTERD_USUARIOREGISTRO <> "T" Then
                 If pTERD_USUARIOREGISTRO = "0" Then
-                    str_Fila += "El campo: pTERD_USUARIOREGISTRO, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pTERD_USUARIOREGISTRO, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pTERD_USUARIOREGISTRO <> "T" Then
                 If pTERD_USUARIOREGISTRO.Length > 30 Then
-                    str_Fila += "El campo: pTERD_USUARIOREGISTRO, supera la longitud permitida. Longitud Permitida: 30.<br>"
+                    str_Validacion += "El campo: pTERD_USUARIOREGISTRO, supera la longitud permitida. Longitud Permitida: 30.<br>"
                 End If
             End If
 
             'validar TERD_STATUS
             If pTERD_STATUS <> "T" Then
                 If pTERD_STATUS = "" Or pTERD_STATUS = " " Then
-                    str_Fila += "El campo: pTERD_STATUS, no acepta valor blanco o espacio. <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, no acepta valor blanco o espacio. <br>"
                 End If
             End If
 
             If pTERD_STATUS <> "T" Then
                 If Not IsNumeric(pTERD_STATUS) Then
-                    str_Fila += "El campo: pTERD_STATUS, solo se aceptan valores númericos. <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, solo se aceptan valores númericos. <br>"
                 End If
             End If
 
             If pTERD_STATUS <> "T" Then
                 If pTERD_STATUS = "0" Then
-                    str_Fila += "El campo: pTERD_STATUS, no acepta valor CERO (0). <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, no acepta valor CERO (0). <br>"
                 End If
             End If
 
             If pTERD_STATUS <> "T" Then
                 If Val(pTERD_STATUS) < 0 Then
-                    str_Fila += "El campo: pTERD_STATUS, no se aceptan valores negativos. <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, no se aceptan valores negativos. <br>"
                 End If
             End If
 
             If pTERD_STATUS <> "T" Then
                 If pTERD_STATUS.IndexOf(".", 0) >= 0 Then
-                    str_Fila += "El campo: pTERD_STATUS, no se aceptan valores decimales. <br>"
+                    str_Validacion += "El campo: pTERD_STATUS, no se aceptan valores decimales. <br>"
                 End If
             End If
 
-            Return str_Fila
+            Return str_Validacion
 
         Catch ex As Exception
             ' Any exception returns only its message, which still stops the status update.
-            str_Fila = ex.Message
-            Return str_Fila
+            str_Validacion = ex.Message
+            Return str_Validacion
         End Try
 
     End Function
