@@ -13,11 +13,11 @@ Public Class C_TBL_Fechas_Programar
 
 
         Dim vl_QueryResult As New DataSet
-        Dim Validar_Datos As String
-        Validar_Datos = Validar_Datos_Get_TBL_Fechas_Programar(pIdx_Fechas_Programar, pFP_FechaInicio, pFP_FechaFin, pFP_Status)
+        Dim str_Validacion As String
+        str_Validacion = Validar_Datos_Get_TBL_Fechas_Programar(pIdx_Fechas_Programar, pFP_FechaInicio, pFP_FechaFin, pFP_Status)
         ' The query runs only on an empty message. Any text, including an exception message from
         ' the validator, is returned as an error DataSet built with code "0".
-        If Validar_Datos = "" Then
+        If str_Validacion = "" Then
             Try
 
                 ' Each value is wrapped in single quotes, and every quote inside it is doubled so
@@ -33,7 +33,7 @@ Public Class C_TBL_Fechas_Programar
                 Return FG_Validaciones.CreaDataSetError("0", str_mensaje)
             End Try
         Else
-            Return FG_Validaciones.CreaDataSetError("0", Validar_Datos)
+            Return FG_Validaciones.CreaDataSetError("0", str_Validacion)
         End If
     End Function
 
@@ -44,7 +44,7 @@ Public Class C_TBL_Fechas_Programar
     ''' </summary>
     Public Function F_SET_INSERT_TBL_Fechas_Programar(ByVal pFP_FechaInicio As String, ByVal pFP_FechaFin As String, ByVal pFP_Usuario As String) As String
         Dim vl_QueryResult As New DataSet
-        Dim Validar_Datos As String
+        Dim str_Validacion As String
 
         Dim v_Cadena As String
 
@@ -52,8 +52,8 @@ Public Class C_TBL_Fechas_Programar
         Dim vl_comm As New SqlClient.SqlCommand
         Dim vl_param As New SqlClient.SqlParameter
 
-        Validar_Datos = Validar_Datos_Insert_TBL_Fechas_Programar(pFP_FechaInicio, pFP_FechaFin, pFP_Usuario)
-        If (Validar_Datos = "") Then
+        str_Validacion = Validar_Datos_Insert_TBL_Fechas_Programar(pFP_FechaInicio, pFP_FechaFin, pFP_Usuario)
+        If (str_Validacion = "") Then
             Try
                 'conexion
                 v_Cadena = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
@@ -64,7 +64,6 @@ Public Class C_TBL_Fechas_Programar
                 vl_comm = New SqlClient.SqlCommand("SP_SET_INSERT_TBL_Fechas_Programar ", vl_conn)
                 vl_comm.CommandType = CommandType.StoredProcedure
                 'Parametros 
-                'Paso 1
 
                 vl_param = New SqlClient.SqlParameter("@PIN_FP_FechaInicio", SqlDbType.NVarChar, 100)
                 vl_param.Direction = ParameterDirection.Input
@@ -103,7 +102,7 @@ Public Class C_TBL_Fechas_Programar
             End Try
 
         Else
-            Return Validar_Datos
+            Return str_Validacion
         End If
     End Function
 
@@ -115,10 +114,10 @@ Public Class C_TBL_Fechas_Programar
                                                        ByVal pFP_Usuario As String, ByVal pFP_Status As String) As DataSet
         Dim vl_QueryResult As New DataSet
 
-        Dim Validar_Datos As String
-        Validar_Datos = Validar_Datos_Update_TBL_Fechas_Programar(pIdx_Fechas_Programar, pFP_FechaInicio, pFP_FechaFin,
+        Dim str_Validacion As String
+        str_Validacion = Validar_Datos_Update_TBL_Fechas_Programar(pIdx_Fechas_Programar, pFP_FechaInicio, pFP_FechaFin,
                                                                   pFP_Usuario, pFP_Status)
-        If Validar_Datos = "" Then
+        If str_Validacion = "" Then
             Try
 
                 str_cadenaSQL = "SP_SET_UPDATE_TBL_Fechas_Programar '" + Replace(pIdx_Fechas_Programar, "'", "''") + "', " &
@@ -133,7 +132,7 @@ Public Class C_TBL_Fechas_Programar
                 Return FG_Validaciones.CreaDataSetError("0", str_mensaje)
             End Try
         Else
-            Return FG_Validaciones.CreaDataSetError("0", Validar_Datos)
+            Return FG_Validaciones.CreaDataSetError("0", str_Validacion)
         End If
     End Function
 
@@ -143,9 +142,9 @@ Public Class C_TBL_Fechas_Programar
     Public Function F_SET_UPDATE_STS_TBL_Fechas_Programar(ByVal pIdx_Fechas_Programar As String, ByVal pFP_Usuario As String, ByVal pFP_Status As String) As DataSet
         Dim vl_QueryResult As New DataSet
 
-        Dim Validar_Datos As String
-        Validar_Datos = Validar_Datos_Update_Sts_TBL_Fechas_Programar(pIdx_Fechas_Programar, pFP_Usuario, pFP_Status)
-        If Validar_Datos = "" Then
+        Dim str_Validacion As String
+        str_Validacion = Validar_Datos_Update_Sts_TBL_Fechas_Programar(pIdx_Fechas_Programar, pFP_Usuario, pFP_Status)
+        If str_Validacion = "" Then
             Try
                 str_cadenaSQL = "SP_SET_UPDATE_TBL_Fechas_Programar_STS '" + Replace(pIdx_Fechas_Programar, "'", "''") + "', " &
                                                                        "'" + Replace(pFP_Usuario, "'", "''") + "', '" + Replace(pFP_Status, "'", "''") + "' "
@@ -156,7 +155,7 @@ Public Class C_TBL_Fechas_Programar
                 Return FG_Validaciones.CreaDataSetError("0", str_mensaje)
             End Try
         Else
-            Return FG_Validaciones.CreaDataSetError("0", Validar_Datos)
+            Return FG_Validaciones.CreaDataSetError("0", str_Validacion)
         End If
     End Function
 

@@ -16,7 +16,7 @@ Public Class C_TBL_Horario_Programar
         Dim dtmFecha As DateTime = New DateTime(sFecha_Reservacion.Substring(0, 4), sFecha_Reservacion.Substring(4, 2), sFecha_Reservacion.Substring(6, 2))
         ' VB converts the enum to the text of its number, not its name, so this holds '0' to '6'.
         ' Both lookups depend on that numeric form, because Val of a day name would be 0.
-        Dim iDayOfWeek As String = dtmFecha.DayOfWeek
+        Dim sDayOfWeek As String = dtmFecha.DayOfWeek
         Dim oDtsFechas_Programar As New Data.DataSet
         ' Every filter is 'T', the value the Get methods here treat as no filter. All date ranges
         ' are read, and the matching is done in the loop below.
@@ -32,11 +32,11 @@ Public Class C_TBL_Horario_Programar
                     ' returns, so overlapping ranges resolve by that order. Once a range matches,
                     ' its result is returned even when it is '0|0|0', and the default hours are
                     ' not consulted.
-                    Return BuscarHorario(oDtrFechas_Programar("Idx_Fechas_Programar").ToString(), iDayOfWeek)
+                    Return BuscarHorario(oDtrFechas_Programar("Idx_Fechas_Programar").ToString(), sDayOfWeek)
                 End If
             End If
         Next
-        Return BuscarHorario_Default(iDayOfWeek)
+        Return BuscarHorario_Default(sDayOfWeek)
     End Function
     ''' <summary>
     ''' Searches the hour rows of one date range for the first whose HP_Dias lists the given day.
