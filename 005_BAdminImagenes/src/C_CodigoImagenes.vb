@@ -143,7 +143,7 @@ Public Class C_CodigoImagenes
 
         ' Returns the header rows that match the filters. Pass "T" for any filter that should not
         ' be applied.
-        Dim myDsObjetoX As New Data.DataSet
+        Dim myDsResultado As New Data.DataSet
         Dim Msj As String
 
         ' Validation messages are joined with "<br>", so an empty string is the only result that
@@ -154,8 +154,8 @@ Public Class C_CodigoImagenes
             Try
                 str_cadenaSQL = "SP_GET_TBL_CABECERO_HOME '" & pId_CabeceroHome & "', '" & pId_Compania & "', '" & Replace(pId_Seccion, "'", "''") & "', '" & pStatus & "'"
 
-                myDsObjetoX = MCC_MyFunciones.TraeDataSetSQL(str_cadenaSQL, str_NombreDataBase)
-                Return myDsObjetoX
+                myDsResultado = MCC_MyFunciones.TraeDataSetSQL(str_cadenaSQL, str_NombreDataBase)
+                Return myDsResultado
 
             Catch ex As Exception
                 str_mensaje = ex.Message
@@ -187,8 +187,8 @@ Public Class C_CodigoImagenes
 
         ' Returns the new header ID as text. When validation fails or an exception is raised, it
         ' returns that message text instead.
-        Dim myDsObjetoX As New Data.DataSet
-        Dim Msj, Salida As String
+        Dim myDsResultado As New Data.DataSet
+        Dim Msj, str_Conexion As String
         Dim MyConection As New SqlClient.SqlConnection
         Dim MyCommand As New SqlClient.SqlCommand
         Dim MyParameter As New SqlClient.SqlParameter
@@ -201,8 +201,8 @@ Public Class C_CodigoImagenes
         If Msj = "" Then
             Try
                 ' C_strConexionSQL maps the database name to a complete connection string.
-                Salida = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
-                MyConection = New SqlClient.SqlConnection(Salida)
+                str_Conexion = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
+                MyConection = New SqlClient.SqlConnection(str_Conexion)
 
                 MyCommand = New SqlClient.SqlCommand("SP_SET_INSERT_TBL_CABECERO_HOME ", MyConection)
 
@@ -269,7 +269,7 @@ Public Class C_CodigoImagenes
                                           ByVal str_NombreDataBase As String) As Data.DataSet
         ' Updates the whole header record. Errors come back as a code "0" DataSet, the same as in
         ' the query method.
-        Dim myDsObjetoX As New Data.DataSet
+        Dim myDsResultado As New Data.DataSet
         Dim Msj As String
 
         'Se validan los campos
@@ -280,8 +280,8 @@ Public Class C_CodigoImagenes
             Try
                 str_cadenaSQL = "SP_SET_UPDATE_TBL_CABECERO_HOME '" & pId_CabeceroHome & "', '" & pId_Compania & "', '" & Replace(pId_Seccion, "'", "''") & "', '" & Replace(pUsuario, "'", "''") & "', '" & pStatus & "'"
 
-                myDsObjetoX = MCC_MyFunciones.EjecutaQuerySQL(str_cadenaSQL, str_NombreDataBase)
-                Return myDsObjetoX
+                myDsResultado = MCC_MyFunciones.EjecutaQuerySQL(str_cadenaSQL, str_NombreDataBase)
+                Return myDsResultado
 
             Catch ex As Exception
                 str_mensaje = ex.Message
@@ -301,7 +301,7 @@ Public Class C_CodigoImagenes
                                             ByVal pUsuario As String, _
                                             ByVal pStatus As String, _
                                             ByVal str_NombreDataBase As String) As Data.DataSet
-        Dim myDsObjetoX As New Data.DataSet
+        Dim myDsResultado As New Data.DataSet
         Dim Msj As String
 
         'Se validan los campos
@@ -313,9 +313,9 @@ Public Class C_CodigoImagenes
                 ' The status must be a positive whole number, because Validar_Datos_Update_Sts
                 ' rejects blank, zero, negative, non-numeric and decimal values.
                 str_cadenaSQL = "SP_SET_UPDATE_TBL_CABECERO_HOME_STS '" & pId_CabeceroHome & "', '" & Replace(pUsuario, "'", "''") & "', '" & pStatus & "' "
-                myDsObjetoX = MCC_MyFunciones.EjecutaQuerySQL(str_cadenaSQL, str_NombreDataBase)
+                myDsResultado = MCC_MyFunciones.EjecutaQuerySQL(str_cadenaSQL, str_NombreDataBase)
 
-                Return myDsObjetoX
+                Return myDsResultado
 
             Catch ex As Exception
                 str_mensaje = ex.Message

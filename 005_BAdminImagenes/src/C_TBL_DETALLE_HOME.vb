@@ -67,8 +67,8 @@ Public Class C_TBL_DETALLE_HOME
         Dim str_Validacion As String
 
 
-        Dim COLConexion As New SqlConnection
-        Dim comand As New SqlCommand
+        Dim sql_Conexion As New SqlConnection
+        Dim comando As New SqlCommand
         Dim MiParam As SqlParameter = New SqlParameter
         str_Validacion = Validar_Datos_Insert_TBL_DETALLE_HOME(pId_CabeceroHome, pCodigo, pUsuario)
 
@@ -76,10 +76,10 @@ Public Class C_TBL_DETALLE_HOME
         If str_Validacion = "" Then
             Try
                 ' Like the other methods, insert resolves the database name through C_strConexionSQL.
-                Dim str_NombreConexion As String = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
-                COLConexion = New SqlConnection(str_NombreConexion)
-                comand = New SqlCommand("SP_SET_INSERT_TBL_DETALLE_HOME ", COLConexion)
-                comand.CommandType = CommandType.StoredProcedure
+                Dim str_Conexion As String = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
+                sql_Conexion = New SqlConnection(str_Conexion)
+                comando = New SqlCommand("SP_SET_INSERT_TBL_DETALLE_HOME ", sql_Conexion)
+                comando.CommandType = CommandType.StoredProcedure
 
 
                 ' The value is the raw string. Validation has already required it to be numeric
@@ -88,40 +88,40 @@ Public Class C_TBL_DETALLE_HOME
                 MiParam = New SqlParameter("@PIN_Id_CabeceroHome", SqlDbType.Decimal, 100)
                 MiParam.Direction = ParameterDirection.Input
                 MiParam.Value = pId_CabeceroHome
-                comand.Parameters.Add(MiParam)
+                comando.Parameters.Add(MiParam)
 
 
                 MiParam = New SqlParameter("@PIN_Codigo", SqlDbType.NVarChar, 2000)
                 MiParam.Direction = ParameterDirection.Input
                 MiParam.Value = pCodigo
-                comand.Parameters.Add(MiParam)
+                comando.Parameters.Add(MiParam)
 
 
                 MiParam = New SqlParameter("@PIN_Usuario", SqlDbType.NVarChar, 100)
                 MiParam.Direction = ParameterDirection.Input
                 MiParam.Value = pUsuario
-                comand.Parameters.Add(MiParam)
+                comando.Parameters.Add(MiParam)
 
                 ' No value is set for this parameter. After ExecuteNonQuery the procedure fills it
                 ' with the id of the new row.
                 MiParam = New SqlParameter("@POU_Id_DetalleHome", SqlDbType.Decimal, 100)
                 MiParam.Direction = ParameterDirection.Output
-                comand.Parameters.Add(MiParam)
+                comando.Parameters.Add(MiParam)
 
 
-                COLConexion.Open()
-                comand.ExecuteNonQuery()
-                COLConexion.Close()
+                sql_Conexion.Open()
+                comando.ExecuteNonQuery()
+                sql_Conexion.Close()
 
                 ' Output parameter values stay on the command after the connection closes, so
                 ' reading the value here still works.
-                Return Convert.ToString(comand.Parameters("@POU_Id_DetalleHome").Value)
+                Return Convert.ToString(comando.Parameters("@POU_Id_DetalleHome").Value)
 
             Catch ex As Exception
                 str_mensaje = ex.Message
                 Return str_mensaje
             Finally
-                COLConexion.Close()
+                sql_Conexion.Close()
             End Try
         Else
             Return str_Validacion

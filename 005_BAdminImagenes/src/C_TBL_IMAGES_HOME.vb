@@ -52,9 +52,9 @@ Public Class C_TBL_IMAGES_HOME
         Dim DS_Datos As DataSet = New DataSet
         Dim str_validacion As String
         Dim str_ConnString As String
-        Dim SQLInsertP As SqlConnection = New SqlConnection()
+        Dim SQLInsertCnn As SqlConnection = New SqlConnection()
         Dim SQLInsertCMD As SqlCommand = New SqlCommand()
-        Dim inPar As SqlParameter = New SqlParameter()
+        Dim SQLInsertPar As SqlParameter = New SqlParameter()
 
 
         str_validacion = Validar_Datos_Insert_TBL_IMAGES_HOME(pIH_NOMBRE_IMG, _
@@ -67,49 +67,49 @@ Public Class C_TBL_IMAGES_HOME
                 ' --------------------------- Procedimiento SET Almacenado ---------------------
                 ' Conecta With Stored Procedure
                 str_ConnString = New MyClsConnection10.C_Conexiones().C_strConexionSQL(str_NombreDataBase)
-                SQLInsertP = New SqlConnection(str_ConnString)
+                SQLInsertCnn = New SqlConnection(str_ConnString)
 
                 ' Create SqlCommand Object
-                SQLInsertCMD = New SqlCommand("SP_SET_INSERT_TBL_IMAGES_HOME_COMPANIA ", SQLInsertP)
+                SQLInsertCMD = New SqlCommand("SP_SET_INSERT_TBL_IMAGES_HOME_COMPANIA ", SQLInsertCnn)
 
                 ' Set SqlCommand Commandtype To Stored Procedure
                 SQLInsertCMD.CommandType = CommandType.StoredProcedure
 
                 ' Add InputParameters And SetValues
-                inPar = New SqlParameter("@PIN_IH_NOMBRE_IMG", SqlDbType.NVarChar, 100)
-                inPar.Direction = ParameterDirection.Input
-                inPar.Value = pIH_NOMBRE_IMG
-                SQLInsertCMD.Parameters.Add(inPar)
+                SQLInsertPar = New SqlParameter("@PIN_IH_NOMBRE_IMG", SqlDbType.NVarChar, 100)
+                SQLInsertPar.Direction = ParameterDirection.Input
+                SQLInsertPar.Value = pIH_NOMBRE_IMG
+                SQLInsertCMD.Parameters.Add(SQLInsertPar)
 
-                inPar = New SqlParameter("@PIN_Id_Compania", SqlDbType.Decimal, 100)
-                inPar.Direction = ParameterDirection.Input
-                inPar.Value = pId_Compania
-                SQLInsertCMD.Parameters.Add(inPar)
+                SQLInsertPar = New SqlParameter("@PIN_Id_Compania", SqlDbType.Decimal, 100)
+                SQLInsertPar.Direction = ParameterDirection.Input
+                SQLInsertPar.Value = pId_Compania
+                SQLInsertCMD.Parameters.Add(SQLInsertPar)
 
-                inPar = New SqlParameter("@PIN_Posicion", SqlDbType.Decimal, 100)
-                inPar.Direction = ParameterDirection.Input
-                inPar.Value = pPosicion
-                SQLInsertCMD.Parameters.Add(inPar)
+                SQLInsertPar = New SqlParameter("@PIN_Posicion", SqlDbType.Decimal, 100)
+                SQLInsertPar.Direction = ParameterDirection.Input
+                SQLInsertPar.Value = pPosicion
+                SQLInsertCMD.Parameters.Add(SQLInsertPar)
 
-                inPar = New SqlParameter("@PIN_USUREG", SqlDbType.NVarChar, 100)
-                inPar.Direction = ParameterDirection.Input
-                inPar.Value = pUSUREG
-                SQLInsertCMD.Parameters.Add(inPar)
+                SQLInsertPar = New SqlParameter("@PIN_USUREG", SqlDbType.NVarChar, 100)
+                SQLInsertPar.Direction = ParameterDirection.Input
+                SQLInsertPar.Value = pUSUREG
+                SQLInsertCMD.Parameters.Add(SQLInsertPar)
 
 
                 ' Add OutputParameters And SetValues
-                inPar = New SqlParameter("@POU_ID_IMAGE_HOME", SqlDbType.Decimal, 100)
-                inPar.Direction = ParameterDirection.Output
-                SQLInsertCMD.Parameters.Add(inPar)
+                SQLInsertPar = New SqlParameter("@POU_ID_IMAGE_HOME", SqlDbType.Decimal, 100)
+                SQLInsertPar.Direction = ParameterDirection.Output
+                SQLInsertCMD.Parameters.Add(SQLInsertPar)
 
                 ' Open Connection To Database
-                SQLInsertP.Open()
+                SQLInsertCnn.Open()
 
                 ' Execute SqlCommand
                 SQLInsertCMD.ExecuteNonQuery()
 
                 ' Close Connection To Database
-                SQLInsertP.Close()
+                SQLInsertCnn.Close()
 
                 F_SET_INSERT_TBL_IMAGES_HOME_COMPANIA = Convert.ToString(SQLInsertCMD.Parameters("@POU_ID_IMAGE_HOME").Value)
 
@@ -117,7 +117,7 @@ Public Class C_TBL_IMAGES_HOME
                 str_mensaje = ex.Message()
                 F_SET_INSERT_TBL_IMAGES_HOME_COMPANIA = str_mensaje
             Finally
-                SQLInsertP.Close()
+                SQLInsertCnn.Close()
             End Try
 
         Else
