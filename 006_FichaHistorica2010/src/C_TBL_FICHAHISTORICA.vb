@@ -13,23 +13,23 @@ Public Class C_TBL_FICHAHISTORICA
         Dim FTD As New C_TBL_FICHAHISTORICADET
         Dim ID_Ficha As String
         Dim Guardar As String
-        Dim esterminado As Integer
-        Dim pasado As Integer
+        Dim iFin As Integer
+        Dim iInicio As Integer
 
         Dim sMsg As String = ""
         'Ejecuta el SP de insertar (devuelve clave de Ficha)
         ID_Ficha = F_SET_INSERT_TBL_FICHAHISTORICA(sUsuario, pDataBase)
 
-        ' pasado is the start of the current chunk and esterminado is its exclusive end.
-        pasado = 0
-        esterminado = 50
+        ' iInicio is the start of the current chunk and iFin is its exclusive end.
+        iInicio = 0
+        iFin = 50
 
         ' Texts shorter than 50 characters skip the split and are written whole from here. An
         ' empty text is written as one empty row.
         sMsg = sTexto
         While (1)
-            If sTexto.Length >= esterminado Then
-                sMsg = sTexto.Substring(pasado, esterminado - pasado)
+            If sTexto.Length >= iFin Then
+                sMsg = sTexto.Substring(iInicio, iFin - iInicio)
                 Dim i As Integer = sMsg.Length
 
                 Do While (1)
@@ -37,7 +37,7 @@ Public Class C_TBL_FICHAHISTORICA
                     If i < 0 Then
                         ' There is no space or slash in the slice, so the chunk is cut at exactly
                         ' 50 characters. This resets the decrements made while scanning.
-                        esterminado = pasado + 50
+                        iFin = iInicio + 50
                         Exit Do
                     End If
                     Dim caracter As String = sMsg.Substring(i, 1)
@@ -49,21 +49,21 @@ Public Class C_TBL_FICHAHISTORICA
                         sMsg = sMsg.Substring(0, i + 1)
                         Exit Do
                     Else
-                        esterminado = esterminado - 1
+                        iFin = iFin - 1
                     End If
                 Loop
                 Guardar = FTD.F_SET_INSERT_TBL_FICHAHISTORICADET(ID_Ficha, sMsg, sUsuario, pDataBase)
-                pasado = esterminado
-                esterminado = pasado + 50
+                iInicio = iFin
+                iFin = iInicio + 50
                 ' Example: for 70 characters with the last space at index 44, the first row is
                 ' characters 0 to 44 (45 characters). The next end would be 95, so the remaining
                 ' 25 characters become the final row.
-                If esterminado > sTexto.Length Then
-                    esterminado = sTexto.Length
-                    sMsg = sTexto.Substring(pasado, esterminado - pasado)
+                If iFin > sTexto.Length Then
+                    iFin = sTexto.Length
+                    sMsg = sTexto.Substring(iInicio, iFin - iInicio)
                     ' Pushing the end past the length sends the next pass to the Else branch,
                     ' which writes the remainder and stops.
-                    esterminado = esterminado + 1
+                    iFin = iFin + 1
                 End If
             Else
                 Guardar = FTD.F_SET_INSERT_TBL_FICHAHISTORICADET(ID_Ficha, sMsg, sUsuario, pDataBase)
@@ -88,13 +88,13 @@ Public Class C_TBL_FICHAHISTORICA
         FTD.F_SET_DELETE_TBL_FICHAHISTORICADET(sID_Ficha, pDataBase)
 
         Dim Guardar As String
-        Dim esterminado As Integer
-        Dim pasado As Integer
+        Dim iFin As Integer
+        Dim iInicio As Integer
 
         Dim sMsg As String = ""
 
-        pasado = 0
-        esterminado = 50
+        iInicio = 0
+        iFin = 50
 
         ' Each LF and CR becomes " ¬". The space gives the splitter a break point, and ¬ is turned
         ' into <br> on display. A CRLF pair yields " ¬ ¬", which shows as two breaks.
@@ -104,14 +104,14 @@ Public Class C_TBL_FICHAHISTORICA
         sMsg = sTexto
 
         While 1
-            If sTexto.Length >= esterminado Then
-                sMsg = sTexto.Substring(pasado, esterminado - pasado)
+            If sTexto.Length >= iFin Then
+                sMsg = sTexto.Substring(iInicio, iFin - iInicio)
                 Dim i As Integer = sMsg.Length
 
                 Do While 1
                     i = i - 1
                     If i < 0 Then
-                        esterminado = pasado + 50
+                        iFin = iInicio + 50
                         Exit Do
                     End If
                     Dim caracter As String = sMsg.Substring(i, 1)
@@ -121,17 +121,17 @@ Public Class C_TBL_FICHAHISTORICA
                         sMsg = sMsg.Substring(0, i + 1)
                         Exit Do
                     Else
-                        esterminado = esterminado - 1
+                        iFin = iFin - 1
                     End If
                 Loop
 
                 Guardar = FTD.F_SET_INSERT_TBL_FICHAHISTORICADET(sID_Ficha, sMsg, sUsuario, pDataBase)
-                pasado = esterminado
-                esterminado = pasado + 50
-                If esterminado > sTexto.Length Then
-                    esterminado = sTexto.Length
-                    sMsg = sTexto.Substring(pasado, esterminado - pasado)
-                    esterminado = esterminado + 1
+                iInicio = iFin
+                iFin = iInicio + 50
+                If iFin > sTexto.Length Then
+                    iFin = sTexto.Length
+                    sMsg = sTexto.Substring(iInicio, iFin - iInicio)
+                    iFin = iFin + 1
                 End If
             Else
                 Guardar = FTD.F_SET_INSERT_TBL_FICHAHISTORICADET(sID_Ficha, sMsg, sUsuario, pDataBase)
