@@ -7,4 +7,4 @@ bash services.sh
 dotnet build BackOffice.sln
 bash webhost.sh
 dotnet test tests/Tests.vbproj --no-build
-dotnet test 002_CaptchaWeb/tests/CaptchaWebTests.csproj --no-build
+dotnet test CaptchaWeb/tests/CaptchaWebTests.csproj --no-build

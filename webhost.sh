@@ -1,6 +1,6 @@
 #!/bin/bash
 # Serves the web parts on 127.0.0.1 with nginx in front of fastcgi-mono-server4 (one per site):
-#   8081  001 Actualiza_Menu.aspx; its menu files live in 001_ActualizarPDFMenus/menus
+#   8081  001 Actualiza_Menu.aspx; its menu files live in ActualizarPDFMenus/menus
 #   8082  002 CaptchaWeb example page
 #   8083  stubs/sw_Tbl_CodigoCaptcha, the captcha service stand-in
 # Logs and nginx's files go to /tmp/backoffice-web. Running it again restarts everything.
@@ -9,10 +9,10 @@ cd "$(dirname "$0")"
 ROOT=$PWD
 RUN=/tmp/backoffice-web
 bash install-missing.sh mono-complete nginx mono-fastcgi-server4
-dotnet build -v q 001_ActualizarPDFMenus/src >/dev/null
-dotnet build -v q 002_CaptchaWeb/example >/dev/null
+dotnet build -v q ActualizarPDFMenus/src >/dev/null
+dotnet build -v q CaptchaWeb/example >/dev/null
 
-mkdir -p $RUN 001_ActualizarPDFMenus/menus
+mkdir -p $RUN ActualizarPDFMenus/menus
 [ -f $RUN/nginx.pid ] && kill "$(cat $RUN/nginx.pid)" 2>/dev/null || true
 sleep 1
 
@@ -20,7 +20,7 @@ sleep 1
 for page in "Peninsula\\SISPENINSULA\\Documentos\\Menu-Desayunos" "Peninsula\\SISPENINSULA\\Documentos\\Menu-Desayuno-Infantil" \
             "Peninsula\\SISPENINSULA\\Documentos\\Menu-Vinos" "Belrolor\\Proximamente\\SISXTASEA\\Documentos\\Menu-Starbucks" \
             "Belrolor\\Proximamente\\SISXTASEA\\Documentos\\Menu-Snack-Belrolor"; do
-  file="001_ActualizarPDFMenus/menus/C:\\inetpub\\wwwroot\\$page.html"
+  file="ActualizarPDFMenus/menus/C:\\inetpub\\wwwroot\\$page.html"
   [ -f "$file" ] || printf '<html><body><a href="Documentos/Menu-20130710.pdf">Menu</a></body></html>\n' > "$file"
 done
 
@@ -61,13 +61,13 @@ http {
   uwsgi_temp_path $RUN/uwsgi;
   scgi_temp_path $RUN/scgi;
 CONF
-start_site menus 8081 001_ActualizarPDFMenus/src 001_ActualizarPDFMenus/menus
-start_site captcha 8082 002_CaptchaWeb/example 002_CaptchaWeb/example
+start_site menus 8081 ActualizarPDFMenus/src ActualizarPDFMenus/menus
+start_site captcha 8082 CaptchaWeb/example CaptchaWeb/example
 start_site captcha-service 8083 stubs/sw_Tbl_CodigoCaptcha stubs/sw_Tbl_CodigoCaptcha
 echo "}" >> $RUN/nginx.conf
 nginx -c $RUN/nginx.conf
 for url in 8081/ 8082/ 8083/sw_Tbl_CodigoCaptcha.asmx; do
   for i in $(seq 60); do curl -sf -o /dev/null "http://127.0.0.1:$url" && break; sleep 1; done
 done
-echo "001 menus page:   http://127.0.0.1:8081/Actualiza_Menu.aspx  (menu files in 001_ActualizarPDFMenus/menus)"
+echo "001 menus page:   http://127.0.0.1:8081/Actualiza_Menu.aspx  (menu files in ActualizarPDFMenus/menus)"
 echo "002 captcha page: http://127.0.0.1:8082/Default.aspx  (logged attempts: stubs/sw_Tbl_CodigoCaptcha/App_Data/intentos.txt)"

@@ -4,14 +4,14 @@ Imports System.Text.RegularExpressions
 
 ''' <summary>
 ''' Through the page served by webhost.sh on 127.0.0.1:8081. The page's C:\inetpub\... paths are
-''' plain file names in the host's working folder, 001_ActualizarPDFMenus/menus.
+''' plain file names in the host's working folder, ActualizarPDFMenus/menus.
 ''' </summary>
 Public Class ActualizarPDFMenusTests
 
     Const Pagina As String = "http://127.0.0.1:8081/Actualiza_Menu.aspx"
     Const Peninsula As String = "C:\inetpub\wwwroot\Peninsula\SISPENINSULA\Documentos\"
     Const Belrolor As String = "C:\inetpub\wwwroot\Belrolor\Proximamente\SISXTASEA\Documentos\"
-    Private Shared ReadOnly Carpeta As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "001_ActualizarPDFMenus", "menus"))
+    Private Shared ReadOnly Carpeta As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "ActualizarPDFMenus", "menus"))
     Private Shared ReadOnly Hoy As String = Date.Now.ToString("yyyyMMdd")
 
     ''' <summary>Reads the page, posts a PDF with one button as a browser would, returns the button's label.</summary>

@@ -1,4 +1,4 @@
--- Schema of 004_BProgramacionHorarios for PostgreSQL (reached through the SQL Server stand-in).
+-- Schema of BProgramacionHorarios for PostgreSQL (reached through the SQL Server stand-in).
 -- One function per procedure the part calls; 'T' as a GET argument means no filter.
 -- Dates are yyyyMMdd text; HP_Dias / HD_Dias list day numbers 1 (Sunday) to 7, each followed by '|'.
 

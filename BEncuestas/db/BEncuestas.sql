@@ -1,4 +1,4 @@
--- Schema of 003_BEncuestas for PostgreSQL (reached through the SQL Server stand-in).
+-- Schema of BEncuestas for PostgreSQL (reached through the SQL Server stand-in).
 -- One function per procedure the part calls; 'T' as a GET argument means no filter.
 
 -- The surveys themselves, with the company that runs each one. No class of this part writes them;

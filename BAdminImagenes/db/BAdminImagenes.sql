@@ -1,4 +1,4 @@
--- Schema of 005_BAdminImagenes for PostgreSQL (reached through the SQL Server stand-in).
+-- Schema of BAdminImagenes for PostgreSQL (reached through the SQL Server stand-in).
 -- One function per procedure the part calls; 'T' as a GET argument means no filter.
 
 CREATE TABLE TBL_COMPANIA (

@@ -1,4 +1,4 @@
--- Schema of 006_FichaHistorica2010 for PostgreSQL (reached through the SQL Server stand-in).
+-- Schema of FichaHistorica2010 for PostgreSQL (reached through the SQL Server stand-in).
 -- One function per procedure the part calls; 'T' as a GET argument means no filter.
 
 CREATE TABLE TBL_FICHAHISTORICA (
