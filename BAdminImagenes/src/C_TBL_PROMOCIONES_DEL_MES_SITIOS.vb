@@ -14,8 +14,8 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 str_cadenaSQL = "SP_GET_TBL_PROMOCIONES_DEL_MES_SITIOS '" & pID_PROMOCION & "', '" & pID_DETALLEHOME & "', '" & pID_COMPANIA & "', '" & Replace(pP_NOMBRE_IMG, "'", "''") & "', '" & Replace(pP_NOMBRE_IMG_CONT, "'", "''") & "', '" & Replace(pP_TOOLTIP, "'", "''") & "', '" & pP_POSICION & "', '" & pSTATUS & "'"
                 ds_Datos = MCC_MyFunciones.TraeDataSetSQL(str_cadenaSQL, str_NombreDataBase)
                 Return ds_Datos
-            Catch sqlex As Exception
-                str_mensaje = sqlex.Message
+            Catch ex As Exception
+                str_mensaje = ex.Message
                 Return FG_Validaciones.CreaDataSetError("0", str_mensaje)
             End Try
         Else
@@ -75,8 +75,8 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 str_cadenaSQL = "SP_SET_UPDATE_TBL_PROMOCIONES_DEL_MES_SITIOS '" & pID_PROMOCION & "', '" & pID_DETALLEHOME & "', '" & pID_COMPANIA & "', '" & Replace(pP_NOMBRE_IMG, "'", "''") & "', '" & Replace(pP_NOMBRE_IMG_CONT, "'", "''") & "', '" & Replace(pP_TOOLTIP, "'", "''") & "', '" & pP_POSICION & "', '" & Replace(pUSUREG, "'", "''") & "', '" & pSTATUS & "'"
                 ds_Datos = MCC_MyFunciones.EjecutaQuerySQL(str_cadenaSQL, str_NombreDataBase)
                 Return ds_Datos
-            Catch sqlex As Exception
-                str_mensaje = sqlex.Message
+            Catch ex As Exception
+                str_mensaje = ex.Message
                 Return FG_Validaciones.CreaDataSetError("0", str_mensaje)
             End Try
         Else
@@ -94,8 +94,8 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 str_cadenaSQL = "SP_SET_UPDATE_TBL_PROMOCIONES_DEL_MES_SITIOS_STS '" & pID_PROMOCION & "', '" & Replace(pUSUREG, "'", "''") & "', '" & pSTATUS & "' "
                 ds_Datos = MCC_MyFunciones.EjecutaQuerySQL(str_cadenaSQL, str_NombreDataBase)
                 Return ds_Datos
-            Catch sqlex As Exception
-                str_mensaje = sqlex.Message
+            Catch ex As Exception
+                str_mensaje = ex.Message
                 Return FG_Validaciones.CreaDataSetError("0", str_mensaje)
             End Try
         Else
@@ -777,8 +777,8 @@ Public Class C_TBL_PROMOCIONES_DEL_MES_SITIOS
                 str_cadenaSQL = "SP_SET_UPDATE_TBL_PROMOCIONES_DEL_MES_SITIOS_POSICION '" & pID_PROMOCION & "', '" & pP_POSICION & "', '" & Replace(pUSUREG, "'", "''") & "'"
                 ds_Datos = MCC_MyFunciones.EjecutaQuerySQL(str_cadenaSQL, str_NombreDataBase)
                 Return ds_Datos
-            Catch sqlex As Exception
-                str_mensaje = sqlex.Message
+            Catch ex As Exception
+                str_mensaje = ex.Message
                 Return FG_Validaciones.CreaDataSetError("0", str_mensaje)
             End Try
         Else

@@ -569,12 +569,12 @@ Public Class C_ENCUESTA_RESPUESTAS
     ''' </summary>
     Public Function F_GET_TBL_ENCUESTA_RESPUESTAS(pID_ENCUESTA_RESPUESTAS As String, pID_ENCUESTA As String, pTER_CODIGO_PROMOCION As String, pTER_CODIGO_PROMOCION_DESC As String, pTER_NUMERO_RESERVACION As String, pTER_CORREO_CLIENTE As String, pTER_NOMBRE As String, pTER_FECHA_RESERVACION As String, pTER_FECHA_LANZAMIENTO As String, pTER_FECHA_ENCUESTA As String, pTER_FECHA_INICIAL_PROMO As String, pTER_FECHA_FINAL_PROMO As String, pTER_STATUS As String, str_NombreDataBase As String) As DataSet
         Dim Ds As New DataSet
-        Dim str_Data_sql As String
-        str_Data_sql = Validar_Datos_Get_TBL_ENCUESTA_RESPUESTAS(pID_ENCUESTA_RESPUESTAS, pID_ENCUESTA, pTER_CODIGO_PROMOCION, pTER_CODIGO_PROMOCION_DESC, pTER_NUMERO_RESERVACION, pTER_CORREO_CLIENTE, pTER_NOMBRE, pTER_FECHA_RESERVACION, pTER_FECHA_LANZAMIENTO, pTER_FECHA_ENCUESTA, pTER_FECHA_INICIAL_PROMO, pTER_FECHA_FINAL_PROMO, pTER_STATUS)
+        Dim str_Validacion As String
+        str_Validacion = Validar_Datos_Get_TBL_ENCUESTA_RESPUESTAS(pID_ENCUESTA_RESPUESTAS, pID_ENCUESTA, pTER_CODIGO_PROMOCION, pTER_CODIGO_PROMOCION_DESC, pTER_NUMERO_RESERVACION, pTER_CORREO_CLIENTE, pTER_NOMBRE, pTER_FECHA_RESERVACION, pTER_FECHA_LANZAMIENTO, pTER_FECHA_ENCUESTA, pTER_FECHA_INICIAL_PROMO, pTER_FECHA_FINAL_PROMO, pTER_STATUS)
 
         ' Any message from the validator skips the query and is returned inside an error DataSet
         ' below.
-        If str_Data_sql = "" Then
+        If str_Validacion = "" Then
             Try
 
                 ' Every value is wrapped in single quotes with embedded quotes doubled, so ab'c is
@@ -593,7 +593,7 @@ Public Class C_ENCUESTA_RESPUESTAS
         End If
 
         ' The DataSet carries the full "<br>"-separated list of validation messages.
-        Return FG_Validaciones.CreaDataSetError("0", str_Data_sql)
+        Return FG_Validaciones.CreaDataSetError("0", str_Validacion)
     End Function
 
     ''' <summary>
@@ -603,10 +603,10 @@ Public Class C_ENCUESTA_RESPUESTAS
     ''' </summary>
     Public Function F_SET_UPDATE_TBL_ENCUESTA_RESPUESTAS(pID_ENCUESTA_RESPUESTAS As String, pID_ENCUESTA As String, pTER_CODIGO_PROMOCION As String, pTER_CODIGO_PROMOCION_DESC As String, pTER_NUMERO_RESERVACION As String, pTER_CORREO_CLIENTE As String, pTER_NOMBRE As String, pTER_FECHA_RESERVACION As String, pTER_FECHA_LANZAMIENTO As String, pTER_FECHA_ENCUESTA As String, pTER_FECHA_INICIAL_PROMO As String, pTER_FECHA_FINAL_PROMO As String, pTER_USUARIOREGISTRO As String, pTER_STATUS As String, str_NombreDataBase As String) As DataSet
         Dim Ds As New DataSet
-        Dim str_Data_sql As String
-        str_Data_sql = Validar_Datos_Update_TBL_ENCUESTA_RESPUESTAS(pID_ENCUESTA_RESPUESTAS, pID_ENCUESTA, pTER_CODIGO_PROMOCION, pTER_CODIGO_PROMOCION_DESC, pTER_NUMERO_RESERVACION, pTER_CORREO_CLIENTE, pTER_NOMBRE, pTER_FECHA_RESERVACION, pTER_FECHA_LANZAMIENTO, pTER_FECHA_ENCUESTA, pTER_FECHA_INICIAL_PROMO, pTER_FECHA_FINAL_PROMO, pTER_USUARIOREGISTRO, pTER_STATUS)
+        Dim str_Validacion As String
+        str_Validacion = Validar_Datos_Update_TBL_ENCUESTA_RESPUESTAS(pID_ENCUESTA_RESPUESTAS, pID_ENCUESTA, pTER_CODIGO_PROMOCION, pTER_CODIGO_PROMOCION_DESC, pTER_NUMERO_RESERVACION, pTER_CORREO_CLIENTE, pTER_NOMBRE, pTER_FECHA_RESERVACION, pTER_FECHA_LANZAMIENTO, pTER_FECHA_ENCUESTA, pTER_FECHA_INICIAL_PROMO, pTER_FECHA_FINAL_PROMO, pTER_USUARIOREGISTRO, pTER_STATUS)
 
-        If str_Data_sql = "" Then
+        If str_Validacion = "" Then
             Try
                 ' The quoting rule is the same as for the lookup. The positional order ends with
                 ' user and then status, so swapping parameters here would send values into the
@@ -621,7 +621,7 @@ Public Class C_ENCUESTA_RESPUESTAS
             End Try
         End If
 
-        Return FG_Validaciones.CreaDataSetError("0", str_Data_sql)
+        Return FG_Validaciones.CreaDataSetError("0", str_Validacion)
     End Function
 
     ''' <summary>
@@ -631,10 +631,10 @@ Public Class C_ENCUESTA_RESPUESTAS
     ''' </summary>
     Public Function F_SET_UPDATE_STS_TBL_ENCUESTA_RESPUESTAS(pID_ENCUESTA_RESPUESTAS As String, pTER_USUARIOREGISTRO As String, pTER_STATUS As String, str_NombreDataBase As String) As DataSet
         Dim Ds As New DataSet
-        Dim str_Data_sql As String
-        str_Data_sql = Validar_Datos_Update_Sts_TBL_ENCUESTA_RESPUESTAS(pID_ENCUESTA_RESPUESTAS, pTER_USUARIOREGISTRO, pTER_STATUS)
+        Dim str_Validacion As String
+        str_Validacion = Validar_Datos_Update_Sts_TBL_ENCUESTA_RESPUESTAS(pID_ENCUESTA_RESPUESTAS, pTER_USUARIOREGISTRO, pTER_STATUS)
 
-        If str_Data_sql = "" Then
+        If str_Validacion = "" Then
             Try
 
                 ' Arguments are positional: id, user, status, each single-quoted with embedded
@@ -649,7 +649,7 @@ Public Class C_ENCUESTA_RESPUESTAS
             End Try
         End If
 
-        Return FG_Validaciones.CreaDataSetError("0", str_Data_sql)
+        Return FG_Validaciones.CreaDataSetError("0", str_Validacion)
     End Function
 
     ''' <summary>

@@ -22,7 +22,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                                           pTERD_USUARIOREGISTRO As String, _
                                           str_NombreDataBase As String) As String
         Dim ds_Resultado As New DataSet
-        Dim str_resultadoExec As String
+        Dim str_Validacion As String
         Dim MCC_Conexiones As New MyClsConnection10.C_Conexiones
 
         Dim str_ConexionSQL As String
@@ -31,14 +31,14 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
         Dim parametroSQL As New SqlParameter
 
         'validar datos
-        str_resultadoExec = Validar_Datos_Insert_TBL_ENCUESTA_RESPUESTAS_DET(pID_ENCUESTA_RESPUESTAS, _
+        str_Validacion = Validar_Datos_Insert_TBL_ENCUESTA_RESPUESTAS_DET(pID_ENCUESTA_RESPUESTAS, _
                                           pID_ENCUESTA_PREGUNTAS, _
                                           pTERD_RESPUESTA, _
                                           pTERD_USUARIOREGISTRO)
 
         ' An empty string is the only result that means every field passed. Any message, including
         ' one from a caught exception, blocks the insert before a connection is opened.
-        If str_resultadoExec = "" Then
+        If str_Validacion = "" Then
 
             'Abre conexion a la DB
             Try
@@ -93,7 +93,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                 conexionSQL.Close()
             End Try
         Else
-            Return str_resultadoExec
+            Return str_Validacion
         End If
 
     End Function
@@ -256,16 +256,16 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                                              str_NombreDataBase As String) As DataSet
 
         Dim ds_resultadoSQL As New DataSet
-        Dim str_resultadoExec As String
+        Dim str_Validacion As String
 
-        str_resultadoExec = Validar_Datos_Get_TBL_ENCUESTA_RESPUESTAS_DET(pID_ENCUESTA_RESPUESTAS_DET, _
+        str_Validacion = Validar_Datos_Get_TBL_ENCUESTA_RESPUESTAS_DET(pID_ENCUESTA_RESPUESTAS_DET, _
                                              pID_ENCUESTA_RESPUESTAS, _
                                              pID_ENCUESTA_PREGUNTAS, _
                                              pTERD_RESPUESTA, _
                                              pTERD_STATUS)
 
         ' Only an empty validation result lets the query run.
-        If str_resultadoExec = "" Then
+        If str_Validacion = "" Then
             Try
                 ' Each argument is sent as a quoted literal in a positional procedure call, so the
                 ' order must match the procedure's parameter order. Doubling single quotes keeps a
@@ -283,7 +283,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                 Return FG_Validaciones.CreaDataSetError("0", str_mensaje)
             End Try
         Else
-            Return FG_Validaciones.CreaDataSetError("0", str_resultadoExec)
+            Return FG_Validaciones.CreaDataSetError("0", str_Validacion)
         End If
     End Function
 
@@ -300,16 +300,16 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                                              str_NombreDataBase As String) As DataSet
 
         Dim ds_resultadoSQL As New DataSet
-        Dim str_resultadoExec As String
+        Dim str_Validacion As String
 
-        str_resultadoExec = Validar_Datos_Update_TBL_ENCUESTA_RESPUESTAS_DET(pID_ENCUESTA_RESPUESTAS_DET, _
+        str_Validacion = Validar_Datos_Update_TBL_ENCUESTA_RESPUESTAS_DET(pID_ENCUESTA_RESPUESTAS_DET, _
                                              pID_ENCUESTA_RESPUESTAS, _
                                              pID_ENCUESTA_PREGUNTAS, _
                                              pTERD_RESPUESTA, _
                                              pTERD_USUARIOREGISTRO, _
                                              pTERD_STATUS)
 
-        If str_resultadoExec = "" Then
+        If str_Validacion = "" Then
             Try
                 ' Six positional arguments in this order: detail id, answer id, question id,
                 ' answer text, user and status.
@@ -327,7 +327,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                 Return FG_Validaciones.CreaDataSetError("0", str_mensaje)
             End Try
         Else
-            Return FG_Validaciones.CreaDataSetError("0", str_resultadoExec)
+            Return FG_Validaciones.CreaDataSetError("0", str_Validacion)
         End If
     End Function
 
@@ -340,13 +340,13 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                                              str_NombreDataBase As String) As DataSet
 
         Dim ds_resultadoSQL As New DataSet
-        Dim str_resultadoExec As String
+        Dim str_Validacion As String
 
-        str_resultadoExec = Validar_Datos_Update_Sts_TBL_ENCUESTA_RESPUESTAS_DET(pID_ENCUESTA_RESPUESTAS_DET, _
+        str_Validacion = Validar_Datos_Update_Sts_TBL_ENCUESTA_RESPUESTAS_DET(pID_ENCUESTA_RESPUESTAS_DET, _
                                              pTERD_USUARIOREGISTRO, _
                                              pTERD_STATUS)
 
-        If str_resultadoExec = "" Then
+        If str_Validacion = "" Then
             Try
                 ' Three positional arguments in this order: detail id, user and status.
                 str_cadenaSQL = "SP_SET_UPDATE_TBL_ENCUESTA_RESPUESTAS_DET_STS '" & Replace(pID_ENCUESTA_RESPUESTAS_DET, "'", "''") & "', '" & _
@@ -360,7 +360,7 @@ Public Class C_TBL_ENCUESTA_RESPUESTAS_DET
                 Return FG_Validaciones.CreaDataSetError("0", str_mensaje)
             End Try
         Else
-            Return FG_Validaciones.CreaDataSetError("0", str_resultadoExec)
+            Return FG_Validaciones.CreaDataSetError("0", str_Validacion)
         End If
     End Function
 
